@@ -1,0 +1,18 @@
+Imports GlobalDefinitions
+
+Public Module Startup
+
+    Public Function MainMenu_ShowDialog() As DialogResult
+        ' Upgrade copies settings from the previous version once; saving the cleared flag skips it
+        ' on later starts.
+        If My.Settings.UpgradeRequired Then
+            My.Settings.Upgrade()
+            My.Settings.UpgradeRequired = False
+            My.Settings.Save()
+        End If
+        BackupUtil.Backup.IsStandAlone = False
+        Using frmMain As New frmMenu
+            Return frmMain.ShowDialog
+        End Using
+    End Function
+End Module
