@@ -543,7 +543,7 @@ Friend Module ADO
         Dim ConnectionString As String
         Select Case database
             Case DB.master
-                If Definitions.DBInfo.AuthorizationMode = Definitions.AuthoMode.SQL_Auth Then
+                If Definitions.DBInfo.AuthorizationMode = Definitions.AuthoMode.SQLAuthorize Then
                     ConnectionString = "server=" & Definitions.DBInfo.Server & _
                         ";Initial Catalog=master;User Id=" & Definitions.DBInfo.UID & _
                         ";Password=" & Definitions.DBInfo.PWD & ";Pooling=false;"
@@ -590,7 +590,7 @@ Friend Module ADO
                     End If
                 End If
 
-                If Definitions.DBInfo.AuthorizationMode = Definitions.AuthoMode.SQL_Auth Then
+                If Definitions.DBInfo.AuthorizationMode = Definitions.AuthoMode.SQLAuthorize Then
                     ConnectionString = "Data Source=" & Definitions.DBInfo.Server _
                             & ";Initial Catalog=" & Definitions.DBInfo.DataBase _
                             & ";Persist Security Info=True;User ID=" & Definitions.DBInfo.UID _

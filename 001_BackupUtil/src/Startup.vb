@@ -2,6 +2,12 @@ Imports GlobalDefinitions
 
 Public Module Startup
 
+    ''' <summary>単独起動: 設定を読み込んでメニューを表示する</summary>
+    Public Sub Main()
+        MEisterDataImport.M_Common.CMN_ReadIniSetting()
+        Application.Run(New frmMenu)
+    End Sub
+
     Public Function MainMenu_ShowDialog() As DialogResult
         ' Upgrade copies settings from the previous version once; saving the cleared flag skips it
         ' on later starts.

@@ -423,7 +423,7 @@ Partial Module M_ADO
                         ' still ends in Return 0 with no message.
                         RowCnt = ADO_AddNewHistory(rh, enm履歴一覧.貸出履歴)
 
-                    Case enm貸出記録の状態遷移.貸出終了のみ,
+                    Case enm貸出記録の状態遷移.貸出終了,
                          enm貸出記録の状態遷移.貸出終了及び貸出開始
                         Dim RentHistoryID As Long = ADO_GetLastRentHistoryID(pEquip.管理No)
                         ' With no earlier loan record, the whole case is skipped. A 貸出終了及び貸出開始

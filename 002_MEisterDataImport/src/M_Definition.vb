@@ -1,6 +1,7 @@
 Imports GlobalDefinitions
 Imports System.Data.SqlClient
-Module M_Definition
+Namespace Global.GlobalDefinitions
+Module Definitions
     ''' <summary>
     ''' Shared connection for the module. Code that uses GdbTX runs its commands on this connection.
     ''' </summary>
@@ -306,6 +307,8 @@ Module M_Definition
         貸出中 = 6
         借用中 = 7
         メーカー修理中 = 8
+        故障 = 9
+        レンタル期限切れ = 10
     End Enum
 
     ''' <summary>
@@ -718,3 +721,4 @@ Module M_Definition
 #End Region
 
 End Module
+End Namespace

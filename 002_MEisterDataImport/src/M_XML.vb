@@ -29,13 +29,16 @@ Module M_XML
         Dim Serializer As XmlSerializer
         Dim FileStream As FileStream
         Try
-            Dim rootPath As String = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System))
-            ' The drive root usually ends with a separator already, as in C:\, so only the folder
-            ' name is appended. The else branch adds the separator when it is missing.
-            If rootPath.Chars(rootPath.Length - 1) = System.IO.Path.DirectorySeparatorChar Then
-                SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "MEister\" + SETTINGXML
-            Else
-                SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "\MEister\" + SETTINGXML
+            ' Without a first command-line argument the settings file sits under the system drive's root.
+            If Environment.GetCommandLineArgs.Length <= 1 Then
+                Dim rootPath As String = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System))
+                ' The drive root usually ends with a separator already, as in C:\, so only the folder
+                ' name is appended. The else branch adds the separator when it is missing.
+                If rootPath.Chars(rootPath.Length - 1) = System.IO.Path.DirectorySeparatorChar Then
+                    SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "MEister\" + SETTINGXML
+                Else
+                    SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "\MEister\" + SETTINGXML
+                End If
             End If
             ' A first command-line argument overrides the default path completely.
             If Environment.GetCommandLineArgs.Length > 1 Then SETTINGFILE = Environment.GetCommandLineArgs(1)
