@@ -1,0 +1,74 @@
+''' <summary>
+''' Drives the programs' real forms: a timer on the UI thread plays the steps in turn while the
+''' program's own code shows its forms and dialogs.
+''' </summary>
+Public Class Ui
+    Public Class [Step]
+        Public Ready As Func(Of Boolean)
+        Public Act As Action
+    End Class
+
+    Private Shared ReadOnly firstSeen As New Dictionary(Of Form, Date)
+
+    ''' <summary>The visible form of that type, once it has been shown for a moment.</summary>
+    Public Shared Function Find(Of T As Form)(Optional match As Func(Of T, Boolean) = Nothing) As T
+        For Each f In Application.OpenForms.OfType(Of T)().ToList()
+            If Not f.Visible OrElse (match IsNot Nothing AndAlso Not match(f)) Then Continue For
+            If Not firstSeen.ContainsKey(f) Then firstSeen(f) = Now
+            If (Now - firstSeen(f)).TotalMilliseconds >= 400 Then Return f
+        Next
+        Return Nothing
+    End Function
+
+    Public Shared Function Shown(Of T As Form)(act As Action(Of T), Optional match As Func(Of T, Boolean) = Nothing) As [Step]
+        Return New [Step] With {.Ready = Function() Find(Of T)(match) IsNot Nothing, .Act = Sub() act(Find(Of T)(match))}
+    End Function
+
+    ''' <summary>Answers the next message box; its text goes to seen when given.</summary>
+    Public Shared Function Answer(result As DialogResult, Optional seen As List(Of String) = Nothing) As [Step]
+        Return Shown(Of Form)(Sub(f)
+                                  If seen IsNot Nothing Then seen.Add(MessageText(f))
+                                  f.DialogResult = result
+                              End Sub, Function(f) f.GetType().Name = "MessageBoxForm")
+    End Function
+
+    Public Shared Function MessageText(f As Form) As String
+        Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return f.Text & ": " & CStr(field.GetValue(f))
+    End Function
+
+    ''' <summary>Runs start, which shows the program's forms, while the steps are played.</summary>
+    Public Shared Sub Run(start As Action, ParamArray steps As [Step]())
+        Dim queue As New Queue(Of [Step])(steps)
+        Dim failure As Exception = Nothing
+        Dim deadline As Date = Now.AddSeconds(90)
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick,
+            Sub()
+                If failure Is Nothing AndAlso Now > deadline Then failure = New TimeoutException("steps left: " & queue.Count)
+                If failure IsNot Nothing Then
+                    For Each f In Application.OpenForms.OfType(Of Form)().Reverse().ToList()
+                        If f.Modal Then f.DialogResult = DialogResult.Cancel Else f.Close()
+                    Next
+                    Return
+                End If
+                If queue.Count = 0 OrElse Not queue.Peek().Ready() Then Return
+                Dim s = queue.Dequeue()
+                Try
+                    s.Act()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub
+        timer.Start()
+        Try
+            start()
+        Finally
+            timer.Stop()
+            timer.Dispose()
+            firstSeen.Clear()
+        End Try
+        If failure IsNot Nothing Then Throw New Exception("UI script failed", failure)
+        Assert.Empty(queue)
+    End Sub
+End Class
