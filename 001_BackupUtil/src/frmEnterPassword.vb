@@ -4,9 +4,9 @@
 Public Class frmEnterPassword
     Inherits Form
 
-    Private WithEvents txtPassword As New TextBox
-    Private WithEvents btnOK As New Button
-    Private WithEvents btnCancel As New Button
+    Friend WithEvents txtPassword As New TextBox
+    Friend WithEvents btnOK As New Button
+    Friend WithEvents btnCancel As New Button
     Private lblMessage As New Label
 
     Public Sub New()

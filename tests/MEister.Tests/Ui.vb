@@ -32,6 +32,16 @@ Public Class Ui
                               End Sub, Function(f) f.GetType().Name = "MessageBoxForm")
     End Function
 
+    ''' <summary>Chooses a path in the next file dialog (Mono's own dialog form).</summary>
+    Public Shared Function ChooseFile(fileName As String) As [Step]
+        Return Shown(Of Form)(Sub(f)
+                                  Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                                  Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
+                                  CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = fileName
+                                  GetType(FileDialog).GetMethod("OnClickOpenSaveButton", flags).Invoke(dialog, {Nothing, EventArgs.Empty})
+                              End Sub, Function(f) f.GetType().Name = "DialogForm")
+    End Function
+
     Public Shared Function MessageText(f As Form) As String
         Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return f.Text & ": " & CStr(field.GetValue(f))
@@ -43,22 +53,27 @@ Public Class Ui
         Dim failure As Exception = Nothing
         Dim deadline As Date = Now.AddSeconds(90)
         Dim timer As New Timer With {.Interval = 100}
+        Dim poster As New Control
+        poster.CreateControl()
         AddHandler timer.Tick,
             Sub()
                 If failure Is Nothing AndAlso Now > deadline Then failure = New TimeoutException("steps left: " & queue.Count)
                 If failure IsNot Nothing Then
-                    For Each f In Application.OpenForms.OfType(Of Form)().Reverse().ToList()
-                        If f.Modal Then f.DialogResult = DialogResult.Cancel Else f.Close()
-                    Next
+                    Dim open = Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Visible).ToList()
+                    Dim modal = open.LastOrDefault(Function(f) f.Modal)
+                    If modal IsNot Nothing Then modal.DialogResult = DialogResult.Cancel Else open.ForEach(Sub(f) f.Close())
                     Return
                 End If
                 If queue.Count = 0 OrElse Not queue.Peek().Ready() Then Return
                 Dim s = queue.Dequeue()
-                Try
-                    s.Act()
-                Catch ex As Exception
-                    failure = ex
-                End Try
+                ' Posted, so that a dialog the step opens runs its own loop outside this handler.
+                poster.BeginInvoke(Sub()
+                                       Try
+                                           s.Act()
+                                       Catch ex As Exception
+                                           failure = ex
+                                       End Try
+                                   End Sub)
             End Sub
         timer.Start()
         Try
@@ -66,6 +81,7 @@ Public Class Ui
         Finally
             timer.Stop()
             timer.Dispose()
+            poster.Dispose()
             firstSeen.Clear()
         End Try
         If failure IsNot Nothing Then Throw New Exception("UI script failed", failure)
