@@ -10,24 +10,6 @@ Public Class BackupUtilDatabaseTests
         Install(Server)
     End Sub
 
-    ''' <summary>Opens the menu from the program's start and runs a job from it, as a host would.</summary>
-    Private Sub FromMenu(job As Action, ParamArray steps As Ui.Step())
-        Ui.Run(AddressOf Startup.Main, {Ui.Shown(Of frmMenu)(Sub(f) f.BeginInvoke(Sub()
-                                                                                      Try
-                                                                                          job()
-                                                                                      Finally
-                                                                                          f.Close()
-                                                                                      End Try
-                                                                                  End Sub))}.Concat(steps).ToArray())
-    End Sub
-
-    Private Shared Function EnterPassword(text As String) As Ui.Step
-        Return Ui.Shown(Of frmEnterPassword)(Sub(f)
-                                                 f.txtPassword.Text = text
-                                                 f.btnOK.PerformClick()
-                                             End Sub)
-    End Function
-
     Private Function BackupFile() As String
         Return Path.Combine(SharedDir, "DBBackup", "medb_Backup.BAK")
     End Function

@@ -7,7 +7,7 @@ Public Class BackupUtilMenuTests
         Install("")
         Dim version As String = Nothing
         Dim dbEnabled, filesEnabled As Boolean
-        Ui.Run(AddressOf Startup.Main,
+        Ui.Run(AddressOf Menu.Start,
                Ui.Shown(Of frmMenu)(Sub(f)
                                         version = f.lblVersion.Text
                                         dbEnabled = f.btnBackup_DB.Enabled OrElse f.btnRestore_DB.Enabled
@@ -20,7 +20,7 @@ Public Class BackupUtilMenuTests
 
         Install("127.0.0.1,1")
         Directory.Delete(SharedDir, True)
-        Ui.Run(AddressOf Startup.Main,
+        Ui.Run(AddressOf Menu.Start,
                Ui.Shown(Of frmMenu)(Sub(f)
                                         dbEnabled = f.btnBackup_DB.Enabled AndAlso f.btnRestore_DB.Enabled
                                         filesEnabled = f.btnBackup_Files.Enabled OrElse f.btnRestore_Files.Enabled

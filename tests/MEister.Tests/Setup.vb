@@ -86,3 +86,26 @@ Public Module Setup
         End Using
     End Function
 End Module
+
+''' <summary>A USB memory: a loop-mounted ext2 image (root only), fresh for each call.</summary>
+Public Module Usb
+    Public Const Drive As String = "/media/usb0"
+
+    Public Sub MountFresh()
+        Run("umount", Drive)
+        Dim image = Path.Combine(Root, "usb.img")
+        Directory.CreateDirectory(Root)
+        Using fs As New FileStream(image, FileMode.Create)
+            fs.SetLength(16 * 1024 * 1024)
+        End Using
+        Assert.Equal(0, Run("mkfs.ext2", "-q -F " & image))
+        Directory.CreateDirectory(Drive)
+        Assert.Equal(0, Run("mount", "-o loop " & image & " " & Drive))
+    End Sub
+
+    Public Function Run(program As String, args As String) As Integer
+        Dim p = Process.Start(New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardError = True})
+        p.WaitForExit()
+        Return p.ExitCode
+    End Function
+End Module

@@ -1,3 +1,4 @@
+Imports BackupUtil
 ''' <summary>
 ''' Drives the programs' real forms: a timer on the UI thread plays the steps in turn while the
 ''' program's own code shows its forms and dialogs.
@@ -42,6 +43,27 @@ Public Class Ui
                               End Sub, Function(f) f.GetType().Name = "DialogForm")
     End Function
 
+    ''' <summary>Chooses a folder in the next folder dialog (Mono's own dialog form).</summary>
+    Public Shared Function ChooseFolder(folder As String) As [Step]
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Return Shown(Of Form)(Sub(f)
+                                  Dim dialog = f.GetType().GetField("owner", flags).GetValue(f)
+                                  GetType(FolderBrowserDialog).GetField("selectedPath", flags).SetValue(dialog, folder)
+                                  GetType(FolderBrowserDialog).GetMethod("OnClickOKButton", flags).Invoke(dialog, {Nothing, EventArgs.Empty})
+                              End Sub, Function(f) f.GetType().Name = "DialogForm" AndAlso TypeOf f.GetType().GetField("owner", flags).GetValue(f) Is FolderBrowserDialog)
+    End Function
+
+    ''' <summary>Holds modifier keys down as Mono's X11 keyboard sees them (Keys.None lets go).</summary>
+    Public Shared Sub HoldKeys(keys As Keys)
+        If Control.ModifierKeys = keys Then Return
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Instance
+        Dim x11 = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim keyboard = x11.GetField("Keyboard", flags).GetValue(Nothing)
+        Dim table = CType(keyboard.GetType().GetField("key_state_table", flags).GetValue(keyboard), Byte())
+        table(&H10) = If((keys And Keys.Shift) = Keys.Shift, CByte(&H80), CByte(0))
+        table(&H11) = If((keys And Keys.Control) = Keys.Control, CByte(&H80), CByte(0))
+    End Sub
+
     Public Shared Function MessageText(f As Form) As String
         Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return f.Text & ": " & CStr(field.GetValue(f))
@@ -64,6 +86,7 @@ Public Class Ui
                     If modal IsNot Nothing Then modal.DialogResult = DialogResult.Cancel Else open.ForEach(Sub(f) f.Close())
                     Return
                 End If
+                If Environment.GetEnvironmentVariable("UI_TRACE") IsNot Nothing Then Console.WriteLine("tick " & queue.Count & " " & String.Join(",", Application.OpenForms.OfType(Of Form)().Select(Function(x) If(x.GetType().Name = "MessageBoxForm", MessageText(x), x.GetType().Name))))
                 If queue.Count = 0 OrElse Not queue.Peek().Ready() Then Return
                 Dim s = queue.Dequeue()
                 ' Posted, so that a dialog the step opens runs its own loop outside this handler.
@@ -88,3 +111,32 @@ Public Class Ui
         Assert.Empty(queue)
     End Sub
 End Class
+
+''' <summary>BackupUtil as a host runs it: the menu from the program's start, then a job.</summary>
+Public Module Menu
+    ''' <summary>Opens the menu from the program's start and runs a job from it, as a host would.</summary>
+    ''' <summary>The program's start in a fresh process: no connection left from an earlier start.</summary>
+    Public Sub Start()
+        GlobalDefinitions.Definitions.GdbCONN = Nothing
+        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        Startup.Main()
+    End Sub
+
+    Public Sub FromMenu(job As Action, ParamArray steps As Ui.Step())
+        Ui.Run(AddressOf Start, {Ui.Shown(Of frmMenu)(Sub(f) f.BeginInvoke(Sub()
+                                                                                      Try
+                                                                                          job()
+                                                                                      Finally
+                                                                                          f.Close()
+                                                                                      End Try
+                                                                                  End Sub))}.Concat(steps).ToArray())
+    End Sub
+
+    Public Function EnterPassword(text As String) As Ui.Step
+        Return Ui.Shown(Of frmEnterPassword)(Sub(f)
+                                                 f.txtPassword.Text = text
+                                                 f.btnOK.PerformClick()
+                                             End Sub)
+    End Function
+
+End Module
