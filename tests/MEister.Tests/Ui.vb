@@ -140,3 +140,23 @@ Public Module Menu
     End Function
 
 End Module
+
+''' <summary>MEisterDataImport as its users start it (a fresh process: no connection left over).</summary>
+Public Module Import
+    Public Sub StartEquipment()
+        GlobalDefinitions.Definitions.GdbCONN = Nothing
+        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        MEisterDataImport.Startup.Main({SettingsFile})
+    End Sub
+
+    Public Sub StartRentHistory()
+        GlobalDefinitions.Definitions.GdbCONN = Nothing
+        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        MEisterDataImport.Startup.Main({SettingsFile, "RentHistory"})
+    End Sub
+
+    ''' <summary>Picks a file through the wizard's own browse button and file dialog.</summary>
+    Public Function Browse(Of T As Form)(fileName As String) As Ui.Step()
+        Return {Ui.Shown(Of T)(Sub(f) CType(f.Controls.Find("btnFileBrowse", True)(0), Button).PerformClick()), Ui.ChooseFile(fileName)}
+    End Function
+End Module
