@@ -168,7 +168,7 @@ SELECT e.EquipCode AS 管理コード, e.ParentCode AS 親管理コード, e.SPD
     ISNULL(e.CategoryCode, '') AS カテゴリコード, ISNULL(c1.CategoryName, '') AS カテゴリ名,
     ISNULL(e.CategoryCodeSub1, '') AS サブカテゴリコード1, ISNULL(c2.CategoryName, '') AS サブカテゴリ名1,
     e.CategoryCodeSub2 AS サブカテゴリコード2, c3.CategoryName AS サブカテゴリ名2,
-    ISNULL(e.ModelCode, 1) AS 型式コード, ISNULL(md.Model, '') AS 型式名, e.SeqNo AS 型式内連番, e.LotNo AS 製造番号,
+    ISNULL(e.ModelCode, 1) AS 型式コード, ISNULL(md.Model, '') AS 型式名, ISNULL(e.SeqNo, 0) AS 型式内連番, e.LotNo AS 製造番号,
     ISNULL(e.SupplierCode, 1) AS 仕入先コード, ISNULL(s.SupplierName, '') AS 仕入先名, s.SupplierKana AS 仕入先カナ名,
     ISNULL(e.MakerCode, 1) AS メーカコード, ISNULL(mk.MakerName, '') AS メーカ名, mk.MakerKana AS カナメーカ名,
     ISNULL(e.ManagementPost, 1) AS 管理部署コード, ISNULL(p.PostName, '') AS 管理部署名
