@@ -37,9 +37,11 @@ Public Module Setup
         Return d
     End Function
 
-    ''' <summary>Runs the installer stand-in as its own process, as if the program had never run.</summary>
+    ''' <summary>Runs the installer stand-in as its own process, as if the programs had never run.</summary>
     Public Sub Install(server As String, Optional database As String = DataBase)
         If Directory.Exists(SharedDir) Then Directory.Delete(SharedDir, True)
+        Dim mappings = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "AldaDex")
+        If Directory.Exists(mappings) Then Directory.Delete(mappings, True)
         Dim p = Process.Start(New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" ""{2}"" ""{3}"" {4} {5} {6}",
             Path.Combine(BinDir(), "Installer.exe"), SettingsFile, SharedDir, server, database, User, Password)) With {.UseShellExecute = False})
         p.WaitForExit()
