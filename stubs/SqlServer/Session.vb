@@ -150,7 +150,6 @@ Public Class Session
         Dim w As New TokenWriter
         Dim ok = Batch(sql, New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase), w)
         w.Done(&HFD, If(ok, 0, TokenWriter.DoneError) Or TxFlag(), 0)
-        If Environment.GetEnvironmentVariable("TDS_TRACE") IsNot Nothing Then Console.Error.WriteLine(sql & ": " & BitConverter.ToString(w.ToArray()))
         _tds.Write(4, w.ToArray())
     End Sub
 
@@ -184,7 +183,6 @@ Public Class Session
             ok = RunProcedure(procName, named, positional, w)
         End If
         w.Done(&HFE, If(ok, 0, TokenWriter.DoneError) Or TxFlag(), 0)
-        If Environment.GetEnvironmentVariable("TDS_TRACE") IsNot Nothing Then Console.Error.WriteLine(procName & ": " & BitConverter.ToString(w.ToArray()))
         _tds.Write(4, w.ToArray())
     End Sub
 

@@ -49,9 +49,9 @@ Public Class ImportWizardTests
         Assert.Equal({"管理No", "機器名称"}, combo.Skip(1))
     End Sub
 
-    ''' <summary>A header row with an empty cell is refused with the code's message.</summary>
+    ''' <summary>A header row with an empty cell, or a cell Excel cannot give a value for, is refused.</summary>
     <Fact>
-    Public Sub SheetWithAnEmptyHeaderCellIsRefused()
+    Public Sub SheetWithAnEmptyHeaderOrAnUnreadableCellIsRefused()
         Xlsx.Write(book, Sheet("機器", {"管理No", Nothing, "機器名称"}, {"A00001", "x", "輸液ポンプ"}))
         Dim nextEnabled As Boolean = True
         Ui.Run(AddressOf Import.StartEquipment,
@@ -63,6 +63,20 @@ Public Class ImportWizardTests
                                                       End Sub)}).ToArray())
         Assert.Contains("項目名が入力されていません", seen.Single())
         Assert.Contains("2列目", seen.Single())
+        Assert.False(nextEnabled)
+
+        Xlsx.Write(book, Sheet("機器", {"管理No", "機器名称"}, {"A00001", "#DIV/0!"}))
+        Dim painted As Color
+        Ui.Run(AddressOf Import.StartEquipment,
+               Import.Browse(Of FA1_FileSelect_MEquipment)(book).Concat({
+               Ui.Answer(DialogResult.OK, seen),
+               Ui.Shown(Of FA1_FileSelect_MEquipment)(Sub(f)
+                                                          painted = f.fg.GetCellRange(1, 1, 1, 1).Style.BackColor
+                                                          nextEnabled = f.btnNext.Enabled
+                                                          f.Close()
+                                                      End Sub)}).ToArray())
+        Assert.Contains("赤で塗りつぶされたセル", seen.Last())
+        Assert.Equal(Color.Red.ToArgb(), painted.ToArgb())
         Assert.False(nextEnabled)
     End Sub
 
