@@ -26,7 +26,7 @@ Public Class ImportWizardTests
         Assert.True(rent)
     End Sub
 
-    ''' <summary>Two sheets: the sheet dialog; the chosen sheet fills the grid and the combos.</summary>
+    ''' <summary>Two sheets: the sheet dialog; the chosen sheet fills the grid and the combos. An .xls loads too.</summary>
     <Fact>
     Public Sub EquipmentWizardLoadsTheChosenSheet()
         Xlsx.Write(book, Sheet("メモ", {"x"}), Sheet("機器", {"管理No", "機器名称"}, {"A00001", "輸液ポンプ"}, {"A00002", "シリンジポンプ"}))
@@ -47,6 +47,16 @@ Public Class ImportWizardTests
         Assert.Equal(3, rows)
         Assert.Equal(2, cols)
         Assert.Equal({"管理No", "機器名称"}, combo.Skip(1))
+
+        ' An Excel 97-2003 book (data/equip.xls: one sheet, a header and two rows) loads the same way.
+        Dim secondRow As Object = Nothing
+        Ui.Run(AddressOf Import.StartEquipment,
+               Import.Browse(Of FA1_FileSelect_MEquipment)(Path.Combine(RepoRoot(), "tests", "MEister.Tests", "data", "equip.xls")).Concat({
+               Ui.Shown(Of FA1_FileSelect_MEquipment)(Sub(f)
+                                                          secondRow = f.fg(2, 1)
+                                                          f.Close()
+                                                      End Sub, Function(f) f.btnNext.Enabled)}).ToArray())
+        Assert.Equal("吸引器", secondRow)
     End Sub
 
     ''' <summary>A header row with an empty cell, or a cell Excel cannot give a value for, is refused.</summary>
