@@ -20,7 +20,6 @@ Public Module Server
 
     ''' <summary>SqlServer.dll port datadir login password [database script.sql]</summary>
     Public Sub Main(args As String())
-        CodePagesEncodingProvider.Instance.GetEncoding(932)
         Encoding.RegisterProvider(CodePagesEncodingProvider.Instance)
         DataDir = Path.GetFullPath(args(1))
         LoginName = args(2)

@@ -38,12 +38,9 @@ Public Class Session
     End Sub
 
     Public Sub Close()
-        SyncLock Lock
-            Sessions.Remove(Me)
-        End SyncLock
+        Kill()
         _db?.Dispose()
         _db = Nothing
-        _client?.Close()
     End Sub
 
     Public Sub Kill()

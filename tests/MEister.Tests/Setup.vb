@@ -46,6 +46,11 @@ Public Module Setup
             Path.Combine(BinDir(), "Installer.exe"), SettingsFile, SharedDir, server, database, User, Password)) With {.UseShellExecute = False})
         p.WaitForExit()
         Assert.Equal(0, p.ExitCode)
+        FreshProcess()
+    End Sub
+
+    ''' <summary>As a new process of the program: no connection left from an earlier start in this one.</summary>
+    Public Sub FreshProcess()
         Definitions.GdbCONN = Nothing
         SqlConnection.ClearAllPools()
     End Sub

@@ -117,8 +117,7 @@ Public Module Menu
     ''' <summary>Opens the menu from the program's start and runs a job from it, as a host would.</summary>
     ''' <summary>The program's start in a fresh process: no connection left from an earlier start.</summary>
     Public Sub Start()
-        GlobalDefinitions.Definitions.GdbCONN = Nothing
-        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        FreshProcess()
         Startup.Main()
     End Sub
 
@@ -144,14 +143,12 @@ End Module
 ''' <summary>MEisterDataImport as its users start it (a fresh process: no connection left over).</summary>
 Public Module Import
     Public Sub StartEquipment()
-        GlobalDefinitions.Definitions.GdbCONN = Nothing
-        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        FreshProcess()
         MEisterDataImport.Startup.Main({SettingsFile})
     End Sub
 
     Public Sub StartRentHistory()
-        GlobalDefinitions.Definitions.GdbCONN = Nothing
-        System.Data.SqlClient.SqlConnection.ClearAllPools()
+        FreshProcess()
         MEisterDataImport.Startup.Main({SettingsFile, "RentHistory"})
     End Sub
 
