@@ -139,12 +139,14 @@ Friend Module ADO
     ''' ------------------------------------------------------------------------------------
     Public Function DropDatabase(database As DB, ByRef msg As String) As Integer
         Try
-            ' The target database's own connection is closed first, because SQL Server refuses to
-            ' drop a database that is in use.
+            ' The target database's own connection is closed and its pool cleared first, because
+            ' SQL Server refuses to drop a database that is in use, and a pooled connection keeps
+            ' its session.
             If Not IsNothing(Definitions.GdbCONN) Then
                 If Definitions.GdbCONN.State = ConnectionState.Open Then
                     DB_Close(DB.MEDB)
                 End If
+                SqlConnection.ClearPool(Definitions.GdbCONN)
             End If
 
             Dim commnad As String

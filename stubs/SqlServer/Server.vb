@@ -1,6 +1,8 @@
 ' Stand-in for Microsoft SQL Server: the server's own state. The master database (a SQLite file,
 ' master.mdf in the data folder) lists the databases in sysdatabases; each database is a SQLite
 ' file holding its tables, views, stored procedures (__procs) and logical file names (__files).
+' The server opens an attached database through its own hard link (attached/ in the data folder),
+' so that a client deleting the data file, which Windows refuses while it is attached, leaves it whole.
 Imports System.Net
 Imports System.Net.Sockets
 
@@ -87,26 +89,43 @@ Public Module Server
         End SyncLock
     End Function
 
+    ''' <summary>The file the server opens for a database: master's own, or the link to an attached one.</summary>
+    Public Function AttachedFile(name As String) As String
+        If String.Equals(name, "master", StringComparison.OrdinalIgnoreCase) Then Return MasterFile
+        Return Path.Combine(DataDir, "attached", name.ToLowerInvariant() & ".mdf")
+    End Function
+
+    <Runtime.InteropServices.DllImport("libc", CharSet:=Runtime.InteropServices.CharSet.Ansi)>
+    Private Function link(oldpath As String, newpath As String) As Integer
+    End Function
+
     Public Sub Register(name As String, file As String)
         SyncLock Lock
             Using c = Open(MasterFile)
                 Exec(c, "INSERT INTO sysdatabases VALUES (@p0, (SELECT MAX(dbid) + 1 FROM sysdatabases), @p1, @p2)", name, file, TdsReader.DateText(Now))
             End Using
+            Directory.CreateDirectory(Path.GetDirectoryName(AttachedFile(name)))
+            IO.File.Delete(AttachedFile(name))
+            If link(file, AttachedFile(name)) <> 0 Then Throw New IOException("cannot link " & file)
         End SyncLock
     End Sub
 
-    Public Sub Unregister(name As String)
+    ''' <summary>Removes a database: its registration, its data file and the server's link to it.</summary>
+    Public Sub Detach(name As String)
+        Dim file = DatabaseFile(name)
         SyncLock Lock
             Using c = Open(MasterFile)
                 Exec(c, "DELETE FROM sysdatabases WHERE name = @p0", name)
             End Using
         End SyncLock
+        IO.File.Delete(file)
+        IO.File.Delete(AttachedFile(name))
     End Sub
 
     ''' <summary>Sessions other than the given one that use the database.</summary>
     Public Function UsersOf(name As String, except As Session) As Integer
         SyncLock Lock
-            Return Sessions.Where(Function(s) s IsNot except AndAlso String.Equals(s.DatabaseName, name, StringComparison.OrdinalIgnoreCase)).Count()
+            Return Sessions.Where(Function(s) s IsNot except AndAlso s.Connected AndAlso String.Equals(s.DatabaseName, name, StringComparison.OrdinalIgnoreCase)).Count()
         End SyncLock
     End Function
 

@@ -28,9 +28,8 @@ Public Class Session
 
     ''' <summary>Opens the database's file, master attached, as this session's current database.</summary>
     Public Sub Use(name As String)
-        Dim file = DatabaseFile(name)
         _db?.Dispose()
-        _db = Open(file)
+        _db = Open(AttachedFile(name))
         If Not String.Equals(name, "master", StringComparison.OrdinalIgnoreCase) Then
             Exec(_db, "ATTACH DATABASE @p0 AS master", MasterFile)
         End If
@@ -49,6 +48,17 @@ Public Class Session
         End SyncLock
         _client?.Close()
     End Sub
+
+    ''' <summary>False once the client has closed its end, before this session's thread has seen it.</summary>
+    Public ReadOnly Property Connected As Boolean
+        Get
+            Try
+                Return Not (_client.Client.Poll(0, SelectMode.SelectRead) AndAlso _client.Available = 0)
+            Catch ex As ObjectDisposedException
+                Return False
+            End Try
+        End Get
+    End Property
 
     Public Sub Run()
         Try
@@ -511,7 +521,7 @@ Public Class Session
             If file Is Nothing Then Fail(w, 911, 16, "Database '" & arg(m.Groups(1).Value) & "' does not exist.") : Return False
             Dim target = ServerPath(arg(m.Groups(2).Value))
             If IO.File.Exists(target) Then IO.File.Delete(target)
-            Using source = Open(file), dest = Open(target)
+            Using source = Open(AttachedFile(arg(m.Groups(1).Value))), dest = Open(target)
                 source.BackupDatabase(dest)
             End Using
             w.Done(doneToken, TokenWriter.DoneMore Or TxFlag(), 0)
@@ -567,8 +577,7 @@ Public Class Session
                     Fail(w, 3013, 16, "RESTORE DATABASE is terminating abnormally.")
                     Return False
                 End If
-                IO.File.Delete(DatabaseFile(dbName))
-                Unregister(dbName)
+                Detach(dbName)
             End If
             Dim placed = files.Select(Function(f) {f(0), If(moves.ContainsKey(f(0)), moves(f(0)), ServerPath(f(1))), f(2)}).ToList()
             Dim dataFile = placed.First(Function(f) f(2) = "D")(1)
@@ -593,8 +602,7 @@ Public Class Session
                 Fail(w, 3702, 16, "Cannot drop database """ & dbName & """ because it is currently in use.")
                 Return False
             End If
-            Unregister(dbName)
-            IO.File.Delete(file)
+            Detach(dbName)
             w.Done(doneToken, TokenWriter.DoneMore Or TxFlag(), 0)
             Return True
         End If

@@ -42,22 +42,53 @@ Public Class BackupUtilDatabaseTests
         Assert.True(File.Exists(Path.Combine(target, "medb_Backup.BAK")))
     End Sub
 
-    ''' <summary>B8: the right password restores the backup; what was written after it is gone.</summary>
+    ''' <summary>B6 then B8 in one run of the menu, a wrong password between: the restore brings back the backup.</summary>
     <Fact>
-    Public Sub RestoreDbBringsBackTheBackedUpData()
-        Query("BACKUP DATABASE medb TO DISK = '" & BackupFile() & "' WITH INIT")
-        Query("INSERT INTO MM_GlobalSettings (FieldName, FieldValue) VALUES ('AfterBackup', 'x')")
+    Public Sub RestoreDbAfterBackupInTheSameRunBringsBackTheBackedUpData()
         Dim result As Boolean
-        FromMenu(Sub() result = Backup.Restore_DB(False),
+        FromMenu(Sub()
+                     Backup.Backup_DB(False)
+                     Query("INSERT INTO MM_GlobalSettings (FieldName, FieldValue) VALUES ('AfterBackup', 'x')")
+                     Backup.Restore_DB(False)
+                     result = Backup.Restore_DB(False)
+                 End Sub,
+                 Ui.Shown(Of frmPrompt_DB)(Sub(f)
+                                               f.txtTargetDir_DB.Text = Path.GetDirectoryName(BackupFile())
+                                               f.btnOK.PerformClick()
+                                           End Sub),
+                 Ui.Answer(DialogResult.Yes),
+                 Ui.Answer(DialogResult.OK),
+                 EnterPassword("wrong"),
+                 Ui.Answer(DialogResult.OK),
                  EnterPassword(DeletePassword),
-                 Ui.Answer(DialogResult.Yes, seen),
+                 Ui.Answer(DialogResult.Yes),
                  Ui.ChooseFile(BackupFile()),
-                 Ui.Answer(DialogResult.OK, seen),
+                 Ui.Answer(DialogResult.OK),
                  Ui.Answer(DialogResult.OK, seen))
         Assert.True(result)
         Assert.Contains("復元しました", seen.Last())
         Assert.Equal(0, Query("SELECT * FROM MM_GlobalSettings WHERE FieldName = 'AfterBackup'").Rows.Count)
         Assert.Equal(1, Query("SELECT * FROM MM_GlobalSettings WHERE FieldName = 'DeletePassword'").Rows.Count)
+    End Sub
+
+    ''' <summary>B8 while another client uses the database: refused, and the database keeps its rows.</summary>
+    <Fact>
+    Public Sub RestoreDbRefusedWhileInUseKeepsTheDatabase()
+        Query("BACKUP DATABASE medb TO DISK = '" & BackupFile() & "' WITH INIT")
+        Query("INSERT INTO MM_GlobalSettings (FieldName, FieldValue) VALUES ('AfterBackup', 'x')")
+        Dim result As Boolean = True
+        Using other As New System.Data.SqlClient.SqlConnection(String.Format("server={0};Initial Catalog=medb;User Id={1};Password={2};Pooling=false", Server, User, Password))
+            other.Open()
+            FromMenu(Sub() result = Backup.Restore_DB(False),
+                     EnterPassword(DeletePassword),
+                     Ui.Answer(DialogResult.Yes),
+                     Ui.ChooseFile(BackupFile()),
+                     Ui.Answer(DialogResult.OK),
+                     Ui.Answer(DialogResult.OK, seen))
+        End Using
+        Assert.False(result)
+        Assert.Contains("復元できません", seen.Last())
+        Assert.Equal(2, Query("SELECT * FROM MM_GlobalSettings").Rows.Count)
     End Sub
 
     ''' <summary>B8's refusals: wrong password, a file not named medb*, a damaged backup.</summary>
