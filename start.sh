@@ -19,7 +19,7 @@ if ! (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
   until (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; do sleep 0.2; done
 fi
 mono stubs/Installer/$bin/Installer.exe "$home/_setting.xml" "$home/shared" "127.0.0.1,$port" medb sa Sa-Passw0rd
-export MONO_IOMAP=all PATH="$root/stubs/shell:$PATH" LD_LIBRARY_PATH="$root/stubs/shell32" LD_PRELOAD="$root/stubs/shell32/libshellexec.so"
+export MONO_IOMAP=all FONTCONFIG_FILE="$root/stubs/fonts/fonts.conf" PATH="$root/stubs/shell:$PATH" LD_LIBRARY_PATH="$root/stubs/shell32" LD_PRELOAD="$root/stubs/shell32/libshellexec.so"
 case "${1:-}" in
   backup) exec mono 001_BackupUtil/src/$bin/BackupUtil.exe "$home/_setting.xml" ;;
   equipment) exec mono 002_MEisterDataImport/src/$bin/MEisterDataImport.exe "$home/_setting.xml" ;;
