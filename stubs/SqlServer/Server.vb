@@ -104,9 +104,10 @@ Public Module Server
             Using c = Open(MasterFile)
                 Exec(c, "INSERT INTO sysdatabases VALUES (@p0, (SELECT MAX(dbid) + 1 FROM sysdatabases), @p1, @p2)", name, file, TdsReader.DateText(Now))
             End Using
-            Directory.CreateDirectory(Path.GetDirectoryName(AttachedFile(name)))
-            IO.File.Delete(AttachedFile(name))
-            If link(file, AttachedFile(name)) <> 0 Then Throw New IOException("cannot link " & file)
+            Dim attached = AttachedFile(name)
+            Directory.CreateDirectory(Path.GetDirectoryName(attached))
+            IO.File.Delete(attached)
+            If link(file, attached) <> 0 Then Throw New IOException("cannot link " & file)
         End SyncLock
     End Sub
 

@@ -517,11 +517,11 @@ Public Class Session
                   End Function
         Dim m = Regex.Match(s, "^BACKUP\s+DATABASE\s+(\S+)\s+TO\s+DISK\s*=\s*(@\w+|N?'(?:[^']|'')*')", Opts)
         If m.Success Then
-            Dim file = DatabaseFile(arg(m.Groups(1).Value))
-            If file Is Nothing Then Fail(w, 911, 16, "Database '" & arg(m.Groups(1).Value) & "' does not exist.") : Return False
+            Dim dbName = arg(m.Groups(1).Value)
+            If DatabaseFile(dbName) Is Nothing Then Fail(w, 911, 16, "Database '" & dbName & "' does not exist.") : Return False
             Dim target = ServerPath(arg(m.Groups(2).Value))
             If IO.File.Exists(target) Then IO.File.Delete(target)
-            Using source = Open(AttachedFile(arg(m.Groups(1).Value))), dest = Open(target)
+            Using source = Open(AttachedFile(dbName)), dest = Open(target)
                 source.BackupDatabase(dest)
             End Using
             w.Done(doneToken, TokenWriter.DoneMore Or TxFlag(), 0)
