@@ -120,8 +120,11 @@ Public Class FA1_FileSelect_MEquipment
         Dim intAdditionalInfo10_ComboBoxIndex As Integer = Me.cboAdditionalInfo_Excel10.SelectedIndex
 
         ' fg_LoadExcel may also apply a saved mapping for this path. The values restored below
-        ' replace it, so the on-screen choices win on refresh.
+        ' replace it, so the on-screen choices win on refresh. A sheet that now has fewer columns,
+        ' or that failed to load, keeps what fg_LoadExcel set.
+        Dim intItemCount As Integer = Me.cboEquipNo_Excel.Items.Count
         Call fg_LoadExcel()
+        If Me.cboEquipNo_Excel.Items.Count < intItemCount Then Exit Sub
 
         Me.cboEquipNo_Excel.SelectedIndex = intEquipNo_ComboBoxIndex
         Me.cboEquipName_Excel.SelectedIndex = intEquipName_ComboBoxIndex
@@ -213,38 +216,44 @@ Public Class FA1_FileSelect_MEquipment
             End If
 
             ' A mapping saved by btnNext_Click for this same path overrides the 0 defaults just
-            ' set by ComboBoxes_Load.
+            ' set by ComboBoxes_Load, when the sheet passed the checks.
             Dim objSelectIndecies As New Classes.SelectIndecies(Me.txtImportFile.Text)
-            If IO.File.Exists(objSelectIndecies.FileName) Then
-                Me.cboEquipNo_Excel.SelectedIndex = objSelectIndecies.cboEquipNo_Excel_SelectedIndex
-                Me.cboEquipName_Excel.SelectedIndex = objSelectIndecies.cboEquipName_Excel_SelectedIndex
-                Me.cboMakerName_Excel.SelectedIndex = objSelectIndecies.cboMakerName_Excel_SelectedIndex
-                Me.cboModelName_Excel.SelectedIndex = objSelectIndecies.cboModelName_Excel_SelectedIndex
-                Me.cboLotNo_Excel.SelectedIndex = objSelectIndecies.cboLotNo_Excel_SelectedIndex
-                Me.cboSupplierName_Excel.SelectedIndex = objSelectIndecies.cboSupplierName_Excel_SelectedIndex
-                Me.cboMangPostName_Excel.SelectedIndex = objSelectIndecies.cboMangPostName_Excel_SelectedIndex
-                Me.cboCategoryName_Excel.SelectedIndex = objSelectIndecies.cboCategoryName_Excel_SelectedIndex
-                Me.cboSubCategoryName1_Excel.SelectedIndex = objSelectIndecies.cboSubCategoryName1_Excel_SelectedIndex
-                Me.cboSubCategoryName2_Excel.SelectedIndex = objSelectIndecies.cboSubCategoryName2_Excel_SelectedIndex
-                Me.cboBihinNo_Excel.SelectedIndex = objSelectIndecies.cboBihinNo_Excel_SelectedIndex
-                Me.cboJanCode_Excel.SelectedIndex = objSelectIndecies.cboJanCode_Excel_SelectedIndex
-                Me.cboApprovalNo_Excel.SelectedIndex = objSelectIndecies.cboApprovalNo_Excel_SelectedIndex
-                Me.cboCapacitance_Excel.SelectedIndex = objSelectIndecies.cboCapacitance_Excel_SelectedIndex
-                Me.cboDateOfPurchase_Excel.SelectedIndex = objSelectIndecies.cboDateOfPurchase_Excel_SelectedIndex
-                Me.cboPurchasePrice_Excel.SelectedIndex = objSelectIndecies.cboPurchasePrice_Excel_SelectedIndex
-                Me.cboFixedPrice_Excel.SelectedIndex = objSelectIndecies.cboFixedPrice_Excel_SelectedIndex
-                Me.cboLife_Excel.SelectedIndex = objSelectIndecies.cboLife_Excel_SelectedIndex
-                Me.cboMemo_Excel.SelectedIndex = objSelectIndecies.cboMemo_Excel_SelectedIndex
-                Me.cboAdditionalInfo_Excel1.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel1_SelectedIndex
-                Me.cboAdditionalInfo_Excel2.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel2_SelectedIndex
-                Me.cboAdditionalInfo_Excel3.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel3_SelectedIndex
-                Me.cboAdditionalInfo_Excel4.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel4_SelectedIndex
-                Me.cboAdditionalInfo_Excel5.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel5_SelectedIndex
-                Me.cboAdditionalInfo_Excel6.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel6_SelectedIndex
-                Me.cboAdditionalInfo_Excel7.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel7_SelectedIndex
-                Me.cboAdditionalInfo_Excel8.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel8_SelectedIndex
-                Me.cboAdditionalInfo_Excel9.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel9_SelectedIndex
-                Me.cboAdditionalInfo_Excel10.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel10_SelectedIndex
+            If Me.btnNext.Enabled AndAlso IO.File.Exists(objSelectIndecies.FileName) Then
+                Try
+                    Me.cboEquipNo_Excel.SelectedIndex = objSelectIndecies.cboEquipNo_Excel_SelectedIndex
+                    Me.cboEquipName_Excel.SelectedIndex = objSelectIndecies.cboEquipName_Excel_SelectedIndex
+                    Me.cboMakerName_Excel.SelectedIndex = objSelectIndecies.cboMakerName_Excel_SelectedIndex
+                    Me.cboModelName_Excel.SelectedIndex = objSelectIndecies.cboModelName_Excel_SelectedIndex
+                    Me.cboLotNo_Excel.SelectedIndex = objSelectIndecies.cboLotNo_Excel_SelectedIndex
+                    Me.cboSupplierName_Excel.SelectedIndex = objSelectIndecies.cboSupplierName_Excel_SelectedIndex
+                    Me.cboMangPostName_Excel.SelectedIndex = objSelectIndecies.cboMangPostName_Excel_SelectedIndex
+                    Me.cboCategoryName_Excel.SelectedIndex = objSelectIndecies.cboCategoryName_Excel_SelectedIndex
+                    Me.cboSubCategoryName1_Excel.SelectedIndex = objSelectIndecies.cboSubCategoryName1_Excel_SelectedIndex
+                    Me.cboSubCategoryName2_Excel.SelectedIndex = objSelectIndecies.cboSubCategoryName2_Excel_SelectedIndex
+                    Me.cboBihinNo_Excel.SelectedIndex = objSelectIndecies.cboBihinNo_Excel_SelectedIndex
+                    Me.cboJanCode_Excel.SelectedIndex = objSelectIndecies.cboJanCode_Excel_SelectedIndex
+                    Me.cboApprovalNo_Excel.SelectedIndex = objSelectIndecies.cboApprovalNo_Excel_SelectedIndex
+                    Me.cboCapacitance_Excel.SelectedIndex = objSelectIndecies.cboCapacitance_Excel_SelectedIndex
+                    Me.cboDateOfPurchase_Excel.SelectedIndex = objSelectIndecies.cboDateOfPurchase_Excel_SelectedIndex
+                    Me.cboPurchasePrice_Excel.SelectedIndex = objSelectIndecies.cboPurchasePrice_Excel_SelectedIndex
+                    Me.cboFixedPrice_Excel.SelectedIndex = objSelectIndecies.cboFixedPrice_Excel_SelectedIndex
+                    Me.cboLife_Excel.SelectedIndex = objSelectIndecies.cboLife_Excel_SelectedIndex
+                    Me.cboMemo_Excel.SelectedIndex = objSelectIndecies.cboMemo_Excel_SelectedIndex
+                    Me.cboAdditionalInfo_Excel1.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel1_SelectedIndex
+                    Me.cboAdditionalInfo_Excel2.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel2_SelectedIndex
+                    Me.cboAdditionalInfo_Excel3.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel3_SelectedIndex
+                    Me.cboAdditionalInfo_Excel4.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel4_SelectedIndex
+                    Me.cboAdditionalInfo_Excel5.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel5_SelectedIndex
+                    Me.cboAdditionalInfo_Excel6.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel6_SelectedIndex
+                    Me.cboAdditionalInfo_Excel7.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel7_SelectedIndex
+                    Me.cboAdditionalInfo_Excel8.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel8_SelectedIndex
+                    Me.cboAdditionalInfo_Excel9.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel9_SelectedIndex
+                    Me.cboAdditionalInfo_Excel10.SelectedIndex = objSelectIndecies.cboAdditionalInfo_Excel10_SelectedIndex
+                Catch ex As ArgumentOutOfRangeException
+                    ' A sheet with fewer columns than the saved mapping starts again from the 0
+                    ' defaults.
+                    ComboBoxes_Load()
+                End Try
             End If
             Me.Refresh()
             ' This is set on any load that reaches this point, including one whose checks failed,
@@ -726,6 +735,7 @@ Public Class FA1_FileSelect_MEquipment
                 Me.Close()
             End If
         End With
+        Frm.Dispose()
     End Sub
 
     ''' <summary>Excelを半角統一したうえで不正な値がある場合警告表示</summary>
@@ -755,7 +765,7 @@ Public Class FA1_FileSelect_MEquipment
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, "エラー", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Stop
+            If Debugger.IsAttached Then Stop
             Return False
         End Try
     End Function

@@ -299,6 +299,7 @@ Public Class FA1_FileSelect_TRentHistory
                 Me.Close()
             End If
         End With
+        FD2.Dispose()
 
     End Sub
     ''' <summary>
@@ -337,7 +338,7 @@ Public Class FA1_FileSelect_TRentHistory
             Return boolExcelChk
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
             Return False
         End Try
     End Function

@@ -577,78 +577,84 @@ Public Class FA2_DataConfirm
         ' all masters and equipment rows written so far, so nothing is saved partially.
         GdbTX = GdbCONN.BeginTransaction()
 
-        '1.1 メーカーマスタに登録
-        rtnVal = Save2Database_M_Maker()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-        '1.2 型式マスタに登録
-        rtnVal = Save2Database_M_Model()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
+        Try
+            '1.1 メーカーマスタに登録
+            rtnVal = Save2Database_M_Maker()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            '1.2 型式マスタに登録
+            rtnVal = Save2Database_M_Model()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
 
-        '2. 業者マスタに登録
-        rtnVal = Save2Database_M_Supplier()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-        '3. 部署マスタに登録
-        rtnVal = Save2Database_M_Post()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-        '4. カテゴリマスタに登録
-        rtnVal = Save2Database_M_Category()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-        '5. サブカテゴリマスタに登録
-        rtnVal = Save2Database_M_SubCategory()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-        '6. カタログマスタに登録
-        rtnVal = Save2Database_M_Catalog()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
-
-
-        '7. 備品マスタに登録
-        rtnVal = Save2Database_M_Equipment()
-        If rtnVal = FunctionReturn.Failed Then
-            GdbTX.Rollback()
-            Cursor.Current = Cursors.Default
-            Exit Sub
-        End If
+            '2. 業者マスタに登録
+            rtnVal = Save2Database_M_Supplier()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            '3. 部署マスタに登録
+            rtnVal = Save2Database_M_Post()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            '4. カテゴリマスタに登録
+            rtnVal = Save2Database_M_Category()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            '5. サブカテゴリマスタに登録
+            rtnVal = Save2Database_M_SubCategory()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
+            '6. カタログマスタに登録
+            rtnVal = Save2Database_M_Catalog()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
 
 
-        Cursor.Current = Cursors.Default
+            '7. 備品マスタに登録
+            rtnVal = Save2Database_M_Equipment()
+            If rtnVal = FunctionReturn.Failed Then
+                GdbTX.Rollback()
+                Cursor.Current = Cursors.Default
+                Exit Sub
+            End If
 
-        Cursor.Current = Cursors.WaitCursor
 
-        ' Only reached when every step before it returned Succeeded. Save2Database_M_Equipment has
-        ' already shown its count message and called Close by this point.
-        If rtnVal = FunctionReturn.Succeeded Then
-            GdbTX.Commit()
-        Else
+            Cursor.Current = Cursors.Default
+
+            Cursor.Current = Cursors.WaitCursor
+
+            ' Only reached when every step before it returned Succeeded. Save2Database_M_Equipment has
+            ' already shown its count message and called Close by this point.
+            If rtnVal = FunctionReturn.Succeeded Then
+                GdbTX.Commit()
+            Else
+                GdbTX.Rollback()
+            End If
+        Catch ex As Exception
+            ' A step that throws is rolled back like one that fails.
             GdbTX.Rollback()
-        End If
+            MessageBox.Show("登録に失敗しました。" & vbCrLf & vbCrLf & ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
 
         Cursor.Current = Cursors.Default
     End Sub

@@ -392,37 +392,42 @@ Public Class FA2_DataConfirm_TRentHistory
         '▽トランザクションの開始
         GdbTX = GdbCONN.BeginTransaction
 
-        '****************************************
-        '未登録のマスタ情報をデータベースに登録
-        '****************************************
-        '部署
-        objTmp = Save2Database_M_Post()
-        ' Each failure jumps to RollBack, so nothing saved by an earlier step remains.
-        If objTmp = FunctionReturn.Failed Then GoTo RollBack
+        Try
+            '****************************************
+            '未登録のマスタ情報をデータベースに登録
+            '****************************************
+            '部署
+            objTmp = Save2Database_M_Post()
+            ' Each failure jumps to RollBack, so nothing saved by an earlier step remains.
+            If objTmp = FunctionReturn.Failed Then GoTo RollBack
 
-        '病名
-        objTmp = Save2Database_M_Disease()
-        If objTmp = FunctionReturn.Failed Then GoTo RollBack
+            '病名
+            objTmp = Save2Database_M_Disease()
+            If objTmp = FunctionReturn.Failed Then GoTo RollBack
 
-        '****************************************
-        'データベースへの登録
-        '****************************************
-        objTmp = Save2Database_T_RentHistory()
-        ' On success, Save2Database_T_RentHistory has already shown the count, set _dlgRet to OK
-        ' and closed the form before the commit below runs.
-        If objTmp = FunctionReturn.Failed Then GoTo RollBack
+            '****************************************
+            'データベースへの登録
+            '****************************************
+            objTmp = Save2Database_T_RentHistory()
+            ' On success, Save2Database_T_RentHistory has already shown the count, set _dlgRet to OK
+            ' and closed the form before the commit below runs.
+            If objTmp = FunctionReturn.Failed Then GoTo RollBack
 
-        '****************************************
-        'トランザクション終了(Commit)
-        '****************************************
-        Cursor.Current = Cursors.Default
-        Cursor.Current = Cursors.WaitCursor
+            '****************************************
+            'トランザクション終了(Commit)
+            '****************************************
+            Cursor.Current = Cursors.Default
+            Cursor.Current = Cursors.WaitCursor
 
-        If objTmp = FunctionReturn.Succeeded Then GdbTX.Commit() Else GoTo RollBack
+            If objTmp = FunctionReturn.Succeeded Then GdbTX.Commit() Else GoTo RollBack
 
-        Cursor.Current = Cursors.Default
+            Cursor.Current = Cursors.Default
 
-        Exit Sub
+            Exit Sub
+        Catch ex As Exception
+            Cursor.Current = Cursors.Default
+            MessageBox.Show("登録に失敗しました。" & vbCrLf & vbCrLf & ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
 
 ' Every failure path reaches here after its own error message has been shown.
 RollBack:

@@ -1118,7 +1118,7 @@ DescriptionAttribute("サブカテゴリ名")> _
   _CapacitanceValue = ""
 
   _ArticleCodeValue = 0               '20120119 ADD start 
-  _ArticleClassValue = ""             '20120119 ADD end
+  _ArticleClassValue = "0"             '20120119 ADD end
 
   _DateOfPurchaseValue = Format(Today, "yyyy/MM/dd")
   _PurchasePriceValue = 0

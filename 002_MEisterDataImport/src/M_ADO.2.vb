@@ -131,6 +131,7 @@ Partial Module M_ADO
 
         Dim NewCdInc As Long = 0
         Dim NewCdChar As Integer = 0
+        Dim NewCdLetter As Integer = -1
 
         Try
             '結果表のイメージを作成
@@ -175,14 +176,15 @@ Partial Module M_ADO
                     Else
                         '同一のカテゴリ名がデータベース上にない場合、データベース上最大カテゴリコード+1×回数を採用
 
-                        drI("カテゴリコード") = ADO_GetNewKey_String(enmMasterName.M_Category, -1, NewCdChar)
+                        drI("カテゴリコード") = ADO_GetNewKey_String(enmMasterName.M_Category, NewCdLetter, NewCdChar)
                         drI("カテゴリ名") = CategoryNameTable.Rows(i)("カテゴリ名")
                         drI("新規") = True
 
                         NewCdInc = NewCdInc + 1
-                        ' The number read from the code just assigned, plus one, becomes the Count
-                        ' for the next call, so the next search starts past it. Nothing is stored
-                        ' yet, so without this two new categories would get the same code.
+                        ' The letter and the number read from the code just assigned, plus one,
+                        ' become the start of the next call, so the next search starts past it.
+                        ' Nothing is stored yet, so without this two new categories would get the
+                        ' same code.
                         NewCdChar = CMN_GetNumericValueFromString(drI("カテゴリコード"), 文字列切り出し.FromRight) + 1
 
                     End If
@@ -609,7 +611,9 @@ Partial Module M_ADO
                 Case enmMasterName.M_Category
                     Const MAX_CODE_CHARACTER As Integer = 90  'Z
                     Const MIN_CODE_CHARACTER As Integer = 65  'A
-                    Dim iChar As Integer = MIN_CODE_CHARACTER
+                    ' retCharCode, when the caller passes the letter of its previous key, is where
+                    ' the search starts.
+                    Dim iChar As Integer = Math.Max(retCharCode, MIN_CODE_CHARACTER)
                     While (iChar <= MAX_CODE_CHARACTER)
                         ' Keys are one letter from A to Z followed by two digits, so Count 7 under
                         ' A gives A07. Letters are walked by character code from 65 to 90.
@@ -631,7 +635,8 @@ Partial Module M_ADO
                             Return NewKey
                         Else
                             ' The Count passed in by the caller applies only to the first letter
-                            ' tried. Each following letter starts again at 00.
+                            ' tried, the one retCharCode gave. Each following letter starts again
+                            ' at 00.
                             Count = 0
                         End If
                         iChar = iChar + 1

@@ -125,6 +125,7 @@ Partial Module M_ADO
                         .CommandText = psSQL
                         .CommandType = CommandType.StoredProcedure
                         .Connection = M_Definition.GdbCONN
+                        If IsNothing(M_Definition.GdbTX) = False Then .Transaction = M_Definition.GdbTX
                         .Parameters.Add(pprmEquipNo)
                         .Parameters.Add(pprmCatalogCode)
                         .Parameters.Add(pprmMode)
@@ -153,7 +154,7 @@ Partial Module M_ADO
 
         Catch ex As Exception
             Call Err_AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Number, Err.Description, ex.StackTrace)
-            pprmOutput.Value = pcmdData.Parameters(0).Value
+            If pcmdData.Parameters.Count > 0 Then pprmOutput.Value = pcmdData.Parameters(0).Value
 
         Finally
             padaData = Nothing

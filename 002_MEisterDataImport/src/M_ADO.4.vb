@@ -367,13 +367,13 @@ Partial Module M_ADO
                 ' The wait cursor is only reset on the new-device path. Update paths leave the
                 ' cursor as the caller set it.
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-                ' A failed status update only shows a message. Execution falls through to Return
-                ' 0, so callers see success although the device row and both counters are already
-                ' written.
+                ' A failed status update shows a message and returns -1, so the caller can roll back
+                ' the device row and both counters.
                 If RowCnt > 0 Then
                     'OKはRowCnt＝１
                 Else
                     MessageBox.Show("ステータス情報の更新に失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                    Return -1
                 End If
             Else
                 ' Loan records are only written for existing devices. For a new device
@@ -419,9 +419,9 @@ Partial Module M_ADO
                             .UserName = LOGINInfo.UserName
                             .Memo = "新規貸出"
                         End With
-                        ' RowCnt from the history calls is never checked. A failed loan record
-                        ' still ends in Return 0 with no message.
+                        ' A failed loan record returns -1.
                         RowCnt = ADO_AddNewHistory(rh, enm履歴一覧.貸出履歴)
+                        If RowCnt = -1 Then Return -1
 
                     Case enm貸出記録の状態遷移.貸出終了,
                          enm貸出記録の状態遷移.貸出終了及び貸出開始
@@ -444,6 +444,7 @@ Partial Module M_ADO
                             .Memo = ""                          'メモは「なし」
                         End With
                         RowCnt = ADO_UpdateHistory(RentHistoryID, rh, enm履歴一覧.貸出履歴)
+                        If RowCnt = -1 Then Return -1
 
                         ' When a loan is reset, the old loan is closed first and a new open loan
                         ' is added after it. Swapping these steps would let the lookup of the last
@@ -485,14 +486,14 @@ Partial Module M_ADO
                             End With
                             '貸出開始の履歴を追加
                             RowCnt = ADO_AddNewHistory(rh1, enm履歴一覧.貸出履歴)
+                            If RowCnt = -1 Then Return -1
                         End If
 
                 End Select
 
             End If
 
-            ' 0 means the device row was written. The later history steps may still have failed,
-            ' as noted above.
+            ' 0 means the device row and the later history steps were written.
             Return 0
         Catch ex As SqlException
             ' Database errors are only logged, with no message box. Callers must check for -1.

@@ -215,6 +215,7 @@ Partial Module M_ADO
                 ' Operation time is measured up to DateOfStatusStart, the moment the equipment
                 ' returns to standby.
                 lngOptime = ADO_GetOperationTime(EquipCode, DateOfStatusStart)
+                If lngOptime = -1 Then Return -1
 
                 prgDataBase = New SqlClient.SqlCommand
 
@@ -272,7 +273,7 @@ Partial Module M_ADO
                 EditHistory.点検終了日 = DateOfStatusStart
                 EditHistory.点検完了フラグ = True
 
-                lngRetVal = ADO_UpdateHistory(EquipCode, EditHistory, enm履歴一覧.定期点検履歴)
+                lngRetVal = ADO_UpdateHistory(lngID, EditHistory, enm履歴一覧.定期点検履歴)
 
 
                 '	処理結果判定
@@ -295,7 +296,9 @@ Partial Module M_ADO
                 prgDataBase.Parameters.AddWithValue("@LastCheckB", Format(DateOfStatusStart, "yyyy/MM/dd HH:mm:ss"))
                 prgDataBase.Parameters.Add("@EquipCode", SqlDbType.VarChar, 17).Value = EquipCode
                 prgDataBase.Connection = GdbCONN
+                If IsNothing(GdbTX) = False Then prgDataBase.Transaction = GdbTX
                 lngRetVal = prgDataBase.ExecuteNonQuery
+                prgDataBase.Dispose()
 
             ElseIf BeforeStatus = enmステータス.修理中 And AfterStatus = enmステータス.待機中 Or BeforeStatus = enmステータス.修理中 And AfterStatus = enmステータス.準備中 Or BeforeStatus = enmステータス.修理中 And AfterStatus = enmステータス.使用中 Or BeforeStatus = enmステータス.修理中 And AfterStatus = enmステータス.定期点検中 Then
 
@@ -356,7 +359,9 @@ Partial Module M_ADO
                 prgDataBase.CommandText = strSQL
                 prgDataBase.Parameters.Add("@EquipCode", SqlDbType.VarChar, 17).Value = EquipCode
                 prgDataBase.Connection = GdbCONN
+                If IsNothing(GdbTX) = False Then prgDataBase.Transaction = GdbTX
                 lngRetVal = prgDataBase.ExecuteNonQuery
+                prgDataBase.Dispose()
 
             ElseIf BeforeStatus = enmステータス.準備中 And AfterStatus = enmステータス.待機中 Then
 
@@ -456,8 +461,8 @@ Partial Module M_ADO
             Else
 
             End If
-            ' On success this is the row count from SP_SetStatus. The early exits return -1, and a
-            ' caught exception ends the function with the default value 0.
+            ' On success this is the row count from SP_SetStatus. The early exits and a caught
+            ' exception return -1.
             Return intRet
 
         Catch exSQL As SqlException
@@ -466,7 +471,7 @@ Partial Module M_ADO
                                Err.Number, _
                                Err.Description, _
                                exSQL.StackTrace)
-
+            Return -1
 
         Catch exDB As Exception
             Call Err_AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name, _
@@ -474,7 +479,8 @@ Partial Module M_ADO
                                Err.Description, _
                                exDB.StackTrace)
 
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
+            Return -1
 
         Finally
 
@@ -488,9 +494,8 @@ Partial Module M_ADO
 
     End Function
     ''' <summary>
-    ''' Returns the time computed by SP_GetOperationTimeFromStatusHistory, or -1 after a logged SQL
-    ''' error. Any other exception returns 0, and that includes a NULL output, which CLng cannot
-    ''' convert.
+    ''' Returns the time computed by SP_GetOperationTimeFromStatusHistory, or -1 after a logged
+    ''' error, a NULL output, which CLng cannot convert, included.
     ''' </summary>
     Public Function ADO_GetOperationTime(ByVal EquipCode As String, ByVal BaseDatetime As Date) As Long
         Dim prgDataBase As SqlClient.SqlCommand     '	データベースコマンドオブジェクト
@@ -558,8 +563,13 @@ Partial Module M_ADO
             Return -1
 
         Catch exDB As Exception
+            Call Err_AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name, _
+                               Err.Number, _
+                               Err.Description, _
+                               exDB.StackTrace)
 
-            Debugger.Break()
+            If Debugger.IsAttached Then Debugger.Break()
+            Return -1
 
         Finally
             ' prgDataBase is still Nothing if opening the connection failed.

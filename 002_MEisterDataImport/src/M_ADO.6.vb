@@ -11,7 +11,7 @@ Partial Module M_ADO
                                         ByVal pClassName As クラス名, _
                                         Optional ByVal tx As System.Data.SqlClient.SqlTransaction = Nothing) As Integer               'ADO_GetData2Class = 0:OK, <0:NG
 
-        ' The result stays 0 unless no row is found.
+        ' The result stays 0 unless no row is found, the class cannot be filled or an error occurs.
         ADO_GetData2Class = 0
 
         Dim UCaseBuf As String = ""
@@ -172,8 +172,7 @@ Partial Module M_ADO
 
             ' Only the first row is used. Any further rows that match the key are ignored.
             Count = rs.Tables(0).Rows.Count
-            ' -9 is the only result that marks a missing record. Any other outcome leaves the 0
-            ' set at the start.
+            ' -9 marks a missing record.
             If Count < 1 Then
                 rs = Nothing
                 Return -9
@@ -411,9 +410,9 @@ Partial Module M_ADO
 
                         ' False marks the catalog as an existing record loaded from the table.
                         .AddNew = False
-                        ' CatalogNo is converted from the key as passed, so a catalog key must be
-                        ' numeric.
-                        .CatalogNo = CInt(pKeyCode)
+                        ' CatalogNo is converted from the key without its "@list_" prefix, so a
+                        ' catalog key must be numeric.
+                        .CatalogNo = CInt(UpperKey)
                         .CatalogName = CStr(rs.Tables(0).Rows(0)("カタログ機器名称"))
                         .MakerCode = CInt(rs.Tables(0).Rows(0)("メーカコード"))
                         .MakerName = CStr(rs.Tables(0).Rows(0)("メーカ名"))
@@ -482,9 +481,14 @@ Partial Module M_ADO
                     ' pClass changes only after every field has been read without error.
                     pClass = Catalog
 
+                Case Else
+                    ' Only the three classes above are filled from the row.
+                    Return -1
             End Select
 
         Catch ex As Exception
+            Err_AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Number, Err.Description, ex.StackTrace)
+            Return -1
         Finally
 
         End Try

@@ -312,13 +312,14 @@ Partial Module M_ADO
         strSQL = "SELECT Max(RentID) AS RentID"
         strSQL = strSQL & vbTab & "FROM T_RentHistory"
         ' The inner query finds the latest DateOfRent for the code. The outer query returns the
-        ' highest RentID among rows with that DateOfRent.
+        ' highest RentID among that code's rows with that DateOfRent.
         strSQL = strSQL & vbTab & "WHERE T_RentHistory.DateOfRent ="
         strSQL = strSQL & vbTab & vbTab & "("
         strSQL = strSQL & vbTab & vbTab & "SELECT Max(T_RentHistory.DateOfRent)"
         strSQL = strSQL & vbTab & vbTab & "FROM T_RentHistory"
         strSQL = strSQL & vbTab & vbTab & "WHERE EquipCode = @EquipCode"
         strSQL = strSQL & vbTab & vbTab & ")"
+        strSQL = strSQL & vbTab & "AND T_RentHistory.EquipCode = @EquipCode"
         Dim da As New SqlClient.SqlDataAdapter(strSQL, GdbCONN)
         ' Nothing becomes an empty string. A Nothing value would leave the parameter unsupplied
         ' and make the query fail.

@@ -449,14 +449,14 @@ Partial Module M_ADO
 
         Catch cException As Exception
             Err_AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name, Err.Number, Err.Description, cException.StackTrace)
+            Return -1
 
         Finally
             MyDS = Nothing
             MyDA = Nothing
         End Try
 
-        ' A SqlException returns -1, but any other exception is only logged and the function
-        ' returns Rec as it stood. That is 0 if the failure came before the rows were counted.
+        ' Rec is the row count. Any exception has already returned -1, after it was logged.
         ADO_GetMaster2Combo = Rec
 
     End Function
@@ -485,6 +485,7 @@ Partial Module M_ADO
 
             '機種名取得
             MODEBUF = ADO_GetData2Class(EquipNo, vMachine, M_Definition.クラス名.機器情報クラス, Nothing)
+            If MODEBUF <> 0 Then Return -1
 
             ' The new HistoryID is the last issued ID plus one, read just before the insert. It is
             ' written explicitly into the row, and it is the value the function returns.
@@ -700,6 +701,7 @@ Partial Module M_ADO
                         '挿入実行
                         .ExecuteNonQuery()
                     End With
+                    cMD.Dispose()
                     i += 1
                 End If
             Next
@@ -708,6 +710,8 @@ Partial Module M_ADO
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
+        Finally
+            If Not IsNothing(cMD) Then cMD.Dispose()
         End Try
 
     End Function
@@ -758,6 +762,7 @@ Partial Module M_ADO
 
                         .ExecuteNonQuery()
                     End With
+                    cMD.Dispose()
                     i += 1
                 End If
 
@@ -767,6 +772,8 @@ Partial Module M_ADO
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbCrLf & vbCrLf & ex.StackTrace, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return -1
+        Finally
+            If Not IsNothing(cMD) Then cMD.Dispose()
         End Try
 
     End Function

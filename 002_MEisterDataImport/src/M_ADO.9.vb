@@ -33,7 +33,7 @@ Partial Module M_ADO
 						' The kana column is derived from the name: it is converted to katakana,
 						' then to narrow characters. For example, a full-width hiragana name
 						' becomes half-width katakana.
-						.Parameters.AddWithValue("@SupplierKana", StrConv(StrConv(dt.Rows(i)("業者名"), vbKatakana), vbNarrow))
+						.Parameters.AddWithValue("@SupplierKana", StrConv(StrConv(dt.Rows(i)("業者名") & "", vbKatakana), vbNarrow))
 						.Connection = M_Definition.GdbCONN        'コネクション
 						' Every insert joins the shared transaction GdbTX. On an exception, the
 						' rows already inserted by this call stay pending in it and the method

@@ -291,10 +291,10 @@ Partial Module M_ADO
                         NewUserRow("未登録") = True
                         NewUserCount += 1
                     End If
-                    ' Only rows for non-blank names are added here. The output can therefore be
-                    ' shorter than UserNameTable, and its row indexes need not match the input.
-                    NewUserTable.Rows.Add(NewUserRow)
                 End If
+                ' Every input row, a blank name included, adds one output row, so the output
+                ' rows match the input rows.
+                NewUserTable.Rows.Add(NewUserRow)
 
             Next
             ADO_GetDT_NewUser = NewUserTable

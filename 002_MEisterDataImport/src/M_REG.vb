@@ -7,12 +7,12 @@ Module M_REG
         '値の名前
         Dim regName As String = ValueName
         Try
-            ' OpenSubKey returns Nothing for a missing key and GetValue returns Nothing for a
-            ' missing value. Either one makes the next line throw NullReferenceException, which
-            ' turns into a Nothing result below.
+            ' OpenSubKey returns Nothing for a missing key, which makes the next line throw
+            ' NullReferenceException and turns into a Nothing result below. A missing value reads
+            ' as Nothing and the key is still closed.
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(regSubKey)
 
-            Dim regVal As String = regKey.GetValue(regName).ToString()
+            Dim regVal As String = CStr(regKey.GetValue(regName))
 
             regKey.Close()
             GetRegInfo = regVal

@@ -20,6 +20,7 @@ Module M_XML
             XML_Serialize = -1
         Finally
             Serializer = Nothing
+            If Not IsNothing(FileStream) Then FileStream.Close()
             FileStream = Nothing
         End Try
     End Function
@@ -51,7 +52,7 @@ Module M_XML
                 Return -1
             End If
             Serializer = New XmlSerializer(GetType(EnvironmentSetting))
-            FileStream = New FileStream(SETTINGFILE, FileMode.Open)
+            FileStream = New FileStream(SETTINGFILE, FileMode.Open, FileAccess.Read)
             ' params is assigned only if deserialization succeeds, so on failure the caller keeps
             ' its earlier value.
             params = DirectCast(Serializer.Deserialize(FileStream), EnvironmentSetting)
@@ -61,6 +62,7 @@ Module M_XML
             XML_Deserialize = -1
         Finally
             Serializer = Nothing
+            If Not IsNothing(FileStream) Then FileStream.Close()
             FileStream = Nothing
         End Try
     End Function

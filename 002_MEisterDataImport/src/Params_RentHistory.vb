@@ -607,6 +607,7 @@ Public Class Params_RentHistory
         _SPD_CommodityCodeValue = ""
         _BihinNoValue = ""
         _EquipNameValue = ""
+        _EquipPictValue = ""
         _CategoryCodeValue = ""
         _CategoryNameValue = ""
         _CategoryCodeSub1Value = ""

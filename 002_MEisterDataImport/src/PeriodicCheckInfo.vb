@@ -247,9 +247,9 @@ Public Class PeriodicCheckInfo
         objPeriodicCheckIntervalMasterInfo.Code = _EquipNo
         ret = M_ADO.ADO_GetDatasetFromSPWithParams(resultDataSet, M_Definition.enmStoredProcWithParams.定期点検間隔, objPeriodicCheckIntervalMasterInfo)
 
-        ' Rows are appended only when the query returns two or more. With zero or one row, the
-        ' arrays keep just entry 0.
-        If resultDataSet.Tables(0).Rows.Count > 1 Then
+        ' Rows are appended when the query returns one or more. With zero rows, the arrays keep
+        ' just entry 0.
+        If resultDataSet.Tables(0).Rows.Count > 0 Then
 
             For i As Integer = 0 To resultDataSet.Tables(0).Rows.Count - 1
 

@@ -1,7 +1,7 @@
 Imports BackupUtil
 
 Public Class BackupUtilMenuTests
-    ''' <summary>B1: the menu opens from the program's start, its buttons follow the settings.</summary>
+    ''' <summary>B1: the menu opens from the program's start, its buttons follow the settings, also from a settings file that cannot be written.</summary>
     <Fact>
     Public Sub MenuOpensWithButtonsFromTheSettings()
         Install("")
@@ -28,5 +28,18 @@ Public Class BackupUtilMenuTests
                                     End Sub))
         Assert.True(dbEnabled)
         Assert.False(filesEnabled)
+
+        Install("")
+        Assert.Equal(0, Usb.Run("chattr", "+i " & SettingsFile))
+        Try
+            Ui.Run(AddressOf Menu.Start,
+                   Ui.Shown(Of frmMenu)(Sub(f)
+                                            dbEnabled = f.btnBackup_DB.Enabled OrElse f.btnRestore_DB.Enabled
+                                            f.Close()
+                                        End Sub))
+        Finally
+            Usb.Run("chattr", "-i " & SettingsFile)
+        End Try
+        Assert.False(dbEnabled)
     End Sub
 End Class

@@ -62,6 +62,23 @@ Public Class EquipmentImportTests
         Assert.Equal("赤", Query("SELECT Value1 FROM T_AdditionalInfoValue WHERE EquipCode = 'A00001'").Rows(0)(0))
     End Sub
 
+    ''' <summary>With every code from A00 to A99 taken, two new categories get two different codes.</summary>
+    <Fact>
+    Public Sub NewCategoriesGetDistinctCodesWhenTheFirstLetterIsFull()
+        For n = 0 To 99
+            Query(String.Format("INSERT INTO M_Category (CategoryCode, CategoryName, CurrentSeqNo, SortOrder) VALUES ('A{0:00}', N'既存{0}', 0, 0)", n))
+        Next
+        Xlsx.Write(book, Sheet("機器", Header,
+            {"A00001", "輸液ポンプ", "テルモ", "TE-171", "L001", "A商事", "ME室", "輸液", "輸液ポンプ類", 100000, 6, "赤"},
+            {"A00002", "心電図モニタ", "日本光電", "BSM", "L002", "B商事", "病棟", "生体情報", "モニタ", 50000, 6, "青"}))
+        Ui.Run(AddressOf Import.StartEquipment, LoadAndMap().Concat({
+               Ui.Shown(Of FA2_DataConfirm)(Sub(f) f.btnNext.PerformClick()),
+               Ui.Answer(DialogResult.Yes, seen),
+               Ui.Answer(DialogResult.OK, seen)}).ToArray())
+        Assert.Contains("2件 登録しました", seen.Last())
+        Assert.Equal({"B00", "B01"}, Query("SELECT CategoryCode FROM M_Equipment ORDER BY EquipCode").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))))
+    End Sub
+
     ''' <summary>The checks on the file step: each refusal writes nothing.</summary>
     <Fact>
     Public Sub InvalidRowsAreRefused()

@@ -90,11 +90,11 @@ Public Class ImportWizardTests
         Assert.False(nextEnabled)
     End Sub
 
-    ''' <summary>The mapping chosen for a file comes back when the same file is loaded again.</summary>
+    ''' <summary>The mapping chosen for a file comes back when the same file is loaded again; refreshed with fewer columns, the combos start over.</summary>
     <Fact>
     Public Sub MappingComesBackForTheSameFile()
         Xlsx.Write(book, Sheet("機器", {"名称", "番号", "メーカ"}, {"輸液ポンプ", "B00001", "テルモ"}))
-        Dim restored As Integer() = Nothing
+        Dim restored As Integer() = Nothing, narrowed As Integer() = Nothing
         Ui.Run(AddressOf Import.StartEquipment,
                Import.Browse(Of FA1_FileSelect_MEquipment)(book).Concat({
                Ui.Shown(Of FA1_FileSelect_MEquipment)(Sub(f)
@@ -109,8 +109,12 @@ Public Class ImportWizardTests
                Import.Browse(Of FA1_FileSelect_MEquipment)(book).Concat({
                Ui.Shown(Of FA1_FileSelect_MEquipment)(Sub(f)
                                                           restored = {f.cboEquipNo_Excel.SelectedIndex, f.cboEquipName_Excel.SelectedIndex, f.cboMakerName_Excel.SelectedIndex}
+                                                          Xlsx.Write(book, Sheet("機器", {"名称", "番号"}, {"輸液ポンプ", "B00001"}))
+                                                          f.btnRefresh.PerformClick()
+                                                          narrowed = {f.cboEquipNo_Excel.SelectedIndex, f.cboEquipName_Excel.SelectedIndex, f.cboMakerName_Excel.SelectedIndex}
                                                           f.Close()
                                                       End Sub, Function(f) f.btnNext.Enabled)}).ToArray())
         Assert.Equal({2, 1, 3}, restored)
+        Assert.Equal({0, 0, 0}, narrowed)
     End Sub
 End Class

@@ -33,11 +33,12 @@ Public Class RentHistoryImportTests
         Xlsx.Write(book, Sheet("インポート用", Header,
             {"A00001", "3階病棟", #1/5/2024 10:00:00 AM#, "山田 太郎", #1/8/2024 9:30:00 AM#, "鈴木 花子", "MRSA"},
             {"A00002", "ICU", #2/1/2024 8:00:00 AM#, "新人 一郎", Nothing, Nothing, Nothing}))
-        Dim newPosts, newDiseases As Integer
+        Dim newPosts, newDiseases, returnUsers As Integer
         Ui.Run(AddressOf Import.StartRentHistory, LoadAndMap(1, 2, 3, 4, 5, 6, 7).Concat({
                Ui.Shown(Of FA2_DataConfirm_TRentHistory)(Sub(f)
                                                              newPosts = f.fgDispPost.Rows.Count - 1
                                                              newDiseases = f.fgDisease.Rows.Count - 1
+                                                             returnUsers = CType(f.fgReturnUser.DataSource, DataView).Table.Select("ユーザ名 = '不明 *'").Length
                                                              f.btnNext.PerformClick()
                                                          End Sub),
                Ui.Answer(DialogResult.Yes, seen),
@@ -45,6 +46,7 @@ Public Class RentHistoryImportTests
         Assert.Contains("2件 登録しました", seen.Last())
         Assert.Equal(2, newPosts)
         Assert.Equal(1, newDiseases)
+        Assert.Equal(1, returnUsers)
         Dim rows = Query("SELECT EquipCode, EquipName, DispositionPostCode, DispositionPostName, DateOfRent, DateOfReturn, UserCode, UserName, " &
                          "UserCode_Return, DiseaseCode, DiseaseName FROM T_RentHistory ORDER BY EquipCode")
         Assert.Equal(2, rows.Rows.Count)
