@@ -109,10 +109,6 @@ Friend Module ADO
                 Dim count As Integer = sqlCmd.ExecuteNonQuery()
             End Using
 
-            If _IsStandAloneMode Then
-                DB_Close(DB.MEDB)
-            End If
-
             Return 0
         Catch ex As SqlException
             [Error].AppendLogFile(System.Reflection.MethodBase.GetCurrentMethod.Name & " (SQLError)", Err.Number, Err.Description, ex.StackTrace, True)
@@ -125,6 +121,9 @@ Friend Module ADO
             MessageBox.Show(ex.Message)
             Return -2
         Finally
+            If _IsStandAloneMode Then
+                DB_Close(DB.MEDB)
+            End If
         End Try
     End Function
 #End Region
@@ -262,10 +261,9 @@ Friend Module ADO
             End Select
 
             'master接続切断時はmaster確認
-            If IsNothing(_DBCONN_MASTER) Then
-                ' Connects only when no master connection object exists. Any existing one must
-                ' already be open, because GetProcesses_medb and KillProcess close it when they
-                ' finish.
+            If IsNothing(_DBCONN_MASTER) OrElse _DBCONN_MASTER.State <> ConnectionState.Open Then
+                ' Connects when no master connection is open, including one that GetProcesses_medb
+                ' or KillProcess closed when they finished.
                 DB_Connect(DB.master)
             End If
 
@@ -551,7 +549,7 @@ Friend Module ADO
                         ";Password=" & Definitions.DBInfo.PWD & ";Pooling=false;"
                 Else
                     ConnectionString = "SERVER=" & Definitions.DBInfo.Server & _
-                        ";DATABASE=" & Definitions.DBInfo.DataBase & _
+                        ";DATABASE=master" & _
                         ";UID=" & System.Environment.UserName & _
                         ";APP=MicrosoftR WindowsR Operating System" & _
                         ";Trusted_Connection=Yes;"
@@ -571,7 +569,8 @@ Friend Module ADO
                     End Using
                 End If
 
-                ' The previous _DBCONN_MASTER object is replaced without being closed here.
+                ' A previous master connection is closed before it is replaced, so it holds no session.
+                If Not IsNothing(_DBCONN_MASTER) Then _DBCONN_MASTER.Close()
                 _DBCONN_MASTER = New SqlConnection(ConnectionString)
                 Try
                     _DBCONN_MASTER.Open()

@@ -107,8 +107,9 @@ Public Module Backup
     ''' データベースのバックアップ処理
     ''' </summary>
     ''' <param name="DoBackground"></param>
+    ''' <returns>バックアップした場合は True</returns>
     ''' <remarks></remarks>
-    Public Sub Backup_DB(ByVal DoBackground As Boolean)
+    Public Function Backup_DB(ByVal DoBackground As Boolean) As Boolean
         Dim destinationPath As String
         ' In background mode the saved setting decides the target and no dialog is shown.
         ' Cancelling the dialog ends without a backup.
@@ -119,7 +120,7 @@ Public Module Backup
                 If flg.ShowDialog = Windows.Forms.DialogResult.OK Then
                     destinationPath = flg.BackupDestination
                 Else
-                    Return
+                    Return False
                 End If
             End Using
         End If
@@ -135,14 +136,15 @@ Public Module Backup
 
         Windows.Forms.Cursor.Current = Cursors.Default
 
-        ' The result is only reported in the foreground. A background failure is silent here.
+        ' The result is only shown in the foreground. In the background the caller reports it.
         If i = 0 Then
             If DoBackground = False Then MessageBox.Show("データベースをバックアップしました。" & vbCrLf & vbCrLf & destinationPath, "情報", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         Else
             If DoBackground = False Then MessageBox.Show("データベースをバックアップできません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-    End Sub
+        Return i = 0
+    End Function
 #End Region
 
     ''' <summary>
@@ -160,8 +162,8 @@ Public Module Backup
     End Function
 
     ''' <summary>
-    ''' Returns False only when the user cancels drive selection or a confirmation. Once confirmed
-    ''' it returns True, whatever the backup steps produce.
+    ''' Returns False when the user cancels drive selection or a confirmation, or when the database
+    ''' backup or the copy to the drive fails.
     ''' </summary>
     Public Function FullBackup(ByVal toUsbMemory As Boolean) As Boolean
         Dim sItem As SelectDriveDialog.DriveInfoItem = Nothing
@@ -203,10 +205,13 @@ Public Module Backup
         My.Settings.BackupDestDir_DB = DB
         My.Settings.Save()
         'データベース
-        Backup_DB(True)
+        If Backup_DB(True) = False Then
+            MessageBox.Show("データベースをバックアップできません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
+        End If
         If toUsbMemory = True Then
             ' This must run after Backup_DB so the fresh database backup is part of the copy.
-            BackupToUsbMemory(sItem)
+            If BackupToUsbMemory(sItem) = False Then Return False
             MessageBox.Show("処理が完了しました。", "情報", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
         Else
             Dim di As New System.IO.DirectoryInfo(Definitions.PATHInfo.SharedFolder)
@@ -264,7 +269,7 @@ Public Module Backup
         End If
 
         If fromUsbMemory = True Then
-            RestoreFromUsbMemory(sItem)
+            If RestoreFromUsbMemory(sItem) = False Then Return False
         End If
         Dim AkiDir As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")   '追加
         My.Settings.BackupDestDir_Full = AkiDir
@@ -277,7 +282,7 @@ Public Module Backup
 
     End Function
 
-    Private Sub BackupToUsbMemory(ByVal item As SelectDriveDialog.DriveInfoItem)
+    Private Function BackupToUsbMemory(ByVal item As SelectDriveDialog.DriveInfoItem) As Boolean
 
         Dim driveFormat As String = item.DriveInfo.DriveFormat
 
@@ -304,19 +309,22 @@ Public Module Backup
         sw.WriteLine(bat.ToString)
         sw.Flush()
         sw.Close()
-        ' Only exceptions from starting the process or deleting the batch reach the Catch.
-        ' robocopy's own result is not inspected.
+        ' A failure to start the process or delete the batch, and a robocopy exit code of 8 or more
+        ' (some files could not be copied), reach the Catch.
         Try
             With New Process
                 .StartInfo.FileName = batPath
                 .Start()
                 .WaitForExit()
+                If .ExitCode >= 8 Then Throw New IO.IOException("robocopy: " & .ExitCode)
             End With
             IO.File.Delete(batPath)
         Catch ex As Exception
             MessageBox.Show("指定されたドライブにバックアップできません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
 #Region "添付ファイル等のバックアップ処理"
     ''' <summary>
@@ -428,10 +436,10 @@ Public Module Backup
         Dim destinationPath As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")
         '復元バックアップファイル決定
         Dim di As New System.IO.DirectoryInfo(destinationPath)
-        Dim bFiles As System.IO.FileInfo() = di.GetFiles
+        Dim bFiles As System.IO.FileInfo() = If(di.Exists, di.GetFiles, New System.IO.FileInfo() {})
         fileName = String.Empty
-        ' With no files it stops. With exactly one file that file is used without asking, whatever
-        ' its extension. With more files the user must choose.
+        ' With no files, or no DBBackup folder, it stops. With exactly one file that file is used
+        ' without asking, whatever its extension. With more files the user must choose.
         If bFiles.Length = 0 Then
             MessageBox.Show("復元に利用できるバックアップファイルがありません。" + vbCrLf + vbCrLf + destinationPath, "復元", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' ContinueOperation is set to False on every abort and to True only after the user
@@ -499,6 +507,7 @@ Public Module Backup
         i = DropDatabase(DB.MEDB, errMessage)
         ' Return values 0 and 1 both let the restore continue; any other value aborts it.
         If (i <> 0 AndAlso i <> 1) Then
+            DB_Close(DB.master)
             Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show("旧データベース(medb)の削除に失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ContinueOperation = False
@@ -508,6 +517,7 @@ Public Module Backup
         i = RestoreDatabase(DB.MEDB, fileName, errMessage, OriDev)
 
         If i <> 0 Then
+            DB_Close(DB.master)
             Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show("データベース(medb)を復元できません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ContinueOperation = False
@@ -571,8 +581,9 @@ Public Module Backup
             serial = ""
         Else
             ' IndexOf is 0-based and Mid is 1-based, so the result starts at the first underscore
-            ' in the full path. For example, "C:\x\medb_1.bak" gives "_1.bak".
-            serial = Mid(fileName, fileName.IndexOf("_") + 1)
+            ' in the full path. For example, "C:\x\medb_1.bak" gives "_1.bak". A path without an
+            ' underscore has no serial.
+            serial = If(fileName.Contains("_"), Mid(fileName, fileName.IndexOf("_") + 1), "")
         End If
 
         ' A .db_ file creates a new database rather than restoring a backup.
@@ -617,6 +628,7 @@ Public Module Backup
         i = DropDatabase(DB.MEDB, errMessage)
         ' Same rule as above: 0 and 1 continue, and any other value aborts.
         If (i <> 0 AndAlso i <> 1) Then
+            DB_Close(DB.master)
             Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show("旧データベース(medb)の削除に失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -625,6 +637,7 @@ Public Module Backup
         i = RestoreDatabase(DB.MEDB, fileName, errMessage, OriDev)
 
         If i <> 0 Then
+            DB_Close(DB.master)
             Windows.Forms.Cursor.Current = Cursors.Default
             MessageBox.Show("データベース(medb)を復元できません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
@@ -644,7 +657,7 @@ Public Module Backup
     ''' /mir makes the local shared folder match the drive. Local files that are not in the backup
     ''' are deleted.
     ''' </summary>
-    Private Sub RestoreFromUsbMemory(ByVal item As SelectDriveDialog.DriveInfoItem)
+    Private Function RestoreFromUsbMemory(ByVal item As SelectDriveDialog.DriveInfoItem) As Boolean
 
         Dim bat As New System.Text.StringBuilder
 
@@ -670,12 +683,15 @@ Public Module Backup
                 .StartInfo.FileName = batPath
                 .Start()
                 .WaitForExit()
+                If .ExitCode >= 8 Then Throw New IO.IOException("robocopy: " & .ExitCode)
             End With
             IO.File.Delete(batPath)
         Catch ex As Exception
             MessageBox.Show("指定されたドライブから復元できません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
-    End Sub
+        Return True
+    End Function
 
 
 #Region "添付ファイル等の復元処理"

@@ -112,7 +112,7 @@ Public Class SelectDriveDialog
 
         'ドロップダウン リストが閉じているときは背景塗りつぶす
         If cboDrives.DroppedDown = False Then
-            e.Graphics.FillRectangle(New SolidBrush(SystemColors.Control), e.Bounds)
+            e.Graphics.FillRectangle(SystemBrushes.Control, e.Bounds)
         End If
 
         'アイコンを描画する
@@ -129,6 +129,7 @@ Public Class SelectDriveDialog
 
         'フォーカスを示す四角を描画する
         e.DrawFocusRectangle()
+        b.Dispose()
     End Sub
 
     Private Sub LoadComboBox()

@@ -6,8 +6,8 @@ Public Class frmMenu
     ''' </summary>
     Dim _dlgRet As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.Cancel
     ''' <summary>
-    ''' While True, FormClosing cancels the next close. Buttons whose DialogResult is Cancel would
-    ''' otherwise close the dialog right after their Click handler.
+    ''' While True, FormClosing cancels the next close and clears it. Buttons whose DialogResult is
+    ''' Cancel would otherwise close the dialog right after their Click handler.
     ''' </summary>
     Dim _canceled As Boolean
 
@@ -73,6 +73,7 @@ Public Class frmMenu
     Private Sub frmMenu_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If (_canceled) Then
             e.Cancel = True
+            _canceled = False
         Else
         End If
     End Sub
@@ -177,6 +178,7 @@ Public Class frmMenu
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Dim fRes As New F_DBProcesses
         Dim dlgRet As System.Windows.Forms.DialogResult = fRes.ShowDialog
+        fRes.Dispose()
 
     End Sub
 

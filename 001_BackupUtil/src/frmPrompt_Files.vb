@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Same flow as the database dialog, but with no permission step. The saved path gets a fixed
-''' subfolder appended unless it already contains today's date folder name.
+''' subfolder appended unless it already ends in it or contains today's date folder name.
 ''' </summary>
 Public Class frmPrompt_Files
 
@@ -114,8 +114,8 @@ Public Class frmPrompt_Files
         Dim sNameFolder As String = String.Format("{0:yyyy年MM月dd日}", Date.Now)
 
         ' This is a substring match on the whole path, so today's name at any level keeps the path
-        ' unchanged.
-        If sTargetDir.Contains(sNameFolder) Then
+        ' unchanged, as does a path saved earlier, which already ends in the fixed subfolder.
+        If sTargetDir.Contains(sNameFolder) OrElse IO.Path.GetFileName(sTargetDir) = "MEisterLEバックアップ" Then
             My.Settings.BackupDestDir_Files = sTargetDir
         Else
             ' Otherwise the stored path is the chosen folder plus this fixed subfolder: a chosen

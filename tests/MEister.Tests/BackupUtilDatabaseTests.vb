@@ -116,6 +116,20 @@ Public Class BackupUtilDatabaseTests
         Assert.Contains("復元できません", seen.Last())
     End Sub
 
+    ''' <summary>B8 from a backup whose path holds no underscore (medb.bak).</summary>
+    <Fact>
+    Public Sub RestoreDbTakesABackupNamedWithoutAnUnderscore()
+        Dim plain = Path.Combine(Root, "medb.bak")
+        Query("BACKUP DATABASE medb TO DISK = '" & plain & "' WITH INIT")
+        Query("INSERT INTO MM_GlobalSettings (FieldName, FieldValue) VALUES ('AfterBackup', 'x')")
+        Dim result As Boolean
+        FromMenu(Sub() result = Backup.Restore_DB(False), EnterPassword(DeletePassword), Ui.Answer(DialogResult.Yes),
+                 Ui.ChooseFile(plain), Ui.Answer(DialogResult.OK), Ui.Answer(DialogResult.OK, seen))
+        Assert.True(result)
+        Assert.Contains("復元しました", seen.Last())
+        Assert.Equal(0, Query("SELECT * FROM MM_GlobalSettings WHERE FieldName = 'AfterBackup'").Rows.Count)
+    End Sub
+
     ''' <summary>B8 with no database installed: the initial medb.db_ file creates it.</summary>
     <Fact>
     Public Sub RestoreDbFromInitialFileCreatesTheDatabase()

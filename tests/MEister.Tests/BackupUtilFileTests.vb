@@ -44,6 +44,25 @@ Public Class BackupUtilFileTests
         Assert.False(File.Exists(Path.Combine(usbCopy, "AttachedFiles", "old.txt")))
     End Sub
 
+    ''' <summary>B2 stops without "done" when the database backup fails or the drive is too small for the copy.</summary>
+    <Fact>
+    Public Sub BackupToUsbStopsWhenTheDatabaseBackupOrTheCopyFails()
+        File.WriteAllBytes(Path.Combine(SharedDir, "AttachedFiles", "big.bin"), Enumerable.Repeat(CByte(1), 20 * 1024 * 1024).ToArray())
+        Dim result As Boolean = True
+        Ui.HoldKeys(Keys.Control)
+        FromMenu(Sub() result = FullBackup(True), PickDrive(Usb.Drive), Ui.Answer(DialogResult.OK, seen), Ui.Answer(DialogResult.OK, seen))
+        Assert.False(result)
+        Assert.Contains("バックアップできません", seen.Last())
+
+        Install(Server, "nodb")
+        result = True
+        Ui.HoldKeys(Keys.Control)
+        FromMenu(Sub() result = FullBackup(True), PickDrive(Usb.Drive), Ui.Answer(DialogResult.OK, seen),
+                 Ui.Answer(DialogResult.OK, seen), Ui.Answer(DialogResult.OK, seen), Ui.Answer(DialogResult.OK, seen))
+        Assert.False(result)
+        Assert.Contains("データベースをバックアップできません", seen.Last())
+    End Sub
+
     ''' <summary>B3: a drive without the backup layout is not offered; with it the files and the database come back.</summary>
     <Fact>
     Public Sub RestoreFromUsbBringsBackFilesAndDatabase()
@@ -66,6 +85,17 @@ Public Class BackupUtilFileTests
         Assert.True(result)
         Assert.True(File.Exists(Path.Combine(SharedDir, "CheckLists", "list.txt")))
         Assert.Equal(0, Query("SELECT * FROM MM_GlobalSettings WHERE FieldName = 'AfterBackup'").Rows.Count)
+    End Sub
+
+    ''' <summary>A full restore from the local shared folder when no backup folder was ever made.</summary>
+    <Fact>
+    Public Sub LocalFullRestoreWithoutABackupFolderSaysThereIsNoBackup()
+        Directory.Delete(Path.Combine(SharedDir, "DBBackup"))
+        Dim result As Boolean = True
+        FromMenu(Sub() result = FullRestore(False), Ui.Answer(DialogResult.OK, seen), EnterPassword(DeletePassword),
+                 Ui.Answer(DialogResult.Yes, seen), Ui.Answer(DialogResult.OK, seen))
+        Assert.False(result)
+        Assert.Contains("バックアップファイルがありません", seen.Last())
     End Sub
 
     ''' <summary>B4 and B5: with Shift held the menu offers backup and restore at any location.</summary>
@@ -98,14 +128,17 @@ Public Class BackupUtilFileTests
         Assert.True(File.Exists(Path.Combine(SharedDir, "AttachedFiles", "back.txt")))
     End Sub
 
-    ''' <summary>B7: the prompt refuses an empty folder; the shared folder is mirrored with its log.</summary>
+    ''' <summary>B7: the prompt refuses an empty folder; the shared folder is mirrored with its log, into the same folder next time.</summary>
     <Fact>
     Public Sub BackupFilesMirrorsIntoTheChosenFolder()
         Dim target = Path.Combine(Root, "files-target")
         If Directory.Exists(target) Then Directory.Delete(target, True)
         Directory.CreateDirectory(target)
         File.WriteAllText(Path.Combine(SharedDir, "AttachedFiles", "a.txt"), "a")
-        FromMenu(Sub() Backup_Files(False),
+        FromMenu(Sub()
+                     Backup_Files(False)
+                     Backup_Files(False)
+                 End Sub,
                  Ui.Shown(Of frmPrompt_Files)(Sub(f)
                                                   f.txtTargetDir_Files.Text = ""
                                                   f.btnOK.PerformClick()
@@ -115,10 +148,13 @@ Public Class BackupUtilFileTests
                                                   f.txtTargetDir_Files.Text = target
                                                   f.btnOK.PerformClick()
                                               End Sub),
+                 Ui.Answer(DialogResult.OK, seen),
+                 Ui.Shown(Of frmPrompt_Files)(Sub(f) f.btnOK.PerformClick()),
                  Ui.Answer(DialogResult.OK, seen))
         Assert.Contains("指定してください", seen(0))
         Assert.Contains("バックアップしました", seen(1))
         Assert.True(File.Exists(Path.Combine(target, "MEisterLEバックアップ", "AttachedFiles", "a.txt")))
+        Assert.False(Directory.Exists(Path.Combine(target, "MEisterLEバックアップ", "MEisterLEバックアップ")))
         Assert.True(File.Exists(Path.Combine(SharedDir, "BackupUtil", "BackupLog_Files.log")))
     End Sub
 
