@@ -80,11 +80,10 @@ Friend Module ADO
             ' E.g. targetdir "D:\bk" with database "medb" gives "D:\bk\medb_Backup.BAK". The path
             ' is resolved on the SQL Server machine, not on this one.
             BAKFile_medb = Dir & Definitions.DBInfo.DataBase & STR_Backup
-            Dim BAKFile_Depreciation As String = Dir & "Depreciation" & STR_Backup
 
             ' WITH INIT overwrites the backup sets already in the file, so each run leaves a
             ' single backup.
-            Dim commnad As String = "BACKUP DATABASE @DataBase TO DISK = @BAKFile WITH INIT"
+            Dim commandText As String = "BACKUP DATABASE @DataBase TO DISK = @BAKFile WITH INIT"
 
             ' _IsStandAloneMode records whether this call opened the connection itself, so only a
             ' connection opened here is closed again below.
@@ -101,12 +100,12 @@ Friend Module ADO
                 Definitions.GdbCONN.Open()
             End If
 
-            Using sqlCmd As New SqlCommand(commnad, Definitions.GdbCONN) With {
+            Using sqlCmd As New SqlCommand(commandText, Definitions.GdbCONN) With {
                 .CommandType = CommandType.Text
             }
                 sqlCmd.Parameters.AddWithValue("@DataBase", Definitions.DBInfo.DataBase)
                 sqlCmd.Parameters.AddWithValue("@BAKFile", BAKFile_medb)
-                Dim count As Integer = sqlCmd.ExecuteNonQuery()
+                sqlCmd.ExecuteNonQuery()
             End Using
 
             Return 0
@@ -148,26 +147,25 @@ Friend Module ADO
                 SqlConnection.ClearPool(Definitions.GdbCONN)
             End If
 
-            Dim commnad As String
-            Dim count As Integer
+            Dim commandText As String
 
             Select Case database
                 Case DB.MEDB
                     ' DROP DATABASE takes no parameter for the name, so the name is bracket-quoted
                     ' with each "]" doubled, e.g. a]b becomes [a]]b], which keeps it a single
                     ' identifier.
-                    commnad = "DROP DATABASE [" & Definitions.DBInfo.DataBase.Replace("]", "]]") & "]"
+                    commandText = "DROP DATABASE [" & Definitions.DBInfo.DataBase.Replace("]", "]]") & "]"
                 Case Else
                     Return -9
             End Select
 
             ' Relies on _DBCONN_MASTER having been opened by DB_Connect(DB.master) before this
             ' call; this function never opens it.
-            Using sqlCmd As New SqlCommand(commnad, _DBCONN_MASTER) With {
+            Using sqlCmd As New SqlCommand(commandText, _DBCONN_MASTER) With {
                 .CommandType = CommandType.Text
             }
                 sqlCmd.CommandTimeout = 180
-                count = sqlCmd.ExecuteNonQuery()
+                sqlCmd.ExecuteNonQuery()
             End Using
 
             Return 0
@@ -206,7 +204,6 @@ Friend Module ADO
     Public Function RestoreDatabase(database As DB, BAKFile As String, ByRef msg As String, dbPath As String) As Integer
         Dim backupFileName As String = Definitions.DBInfo.DataBase     'バックアップファイル名（拡張子なし）
         Dim commandText As String = ""              'コマンド文字列
-        Dim count As Integer                        'コマンド実行件数
         Dim serverPath As String
 
         Try
@@ -277,7 +274,7 @@ Friend Module ADO
                 sqlCmd.Parameters.AddWithValue("@DataBase", Definitions.DBInfo.DataBase)
                 sqlCmd.Parameters.AddWithValue("@MdfFile", move_mdf_file)
                 sqlCmd.Parameters.AddWithValue("@LdfFile", move_ldf_file)
-                count = sqlCmd.ExecuteNonQuery()
+                sqlCmd.ExecuteNonQuery()
             End Using
 
             Return 0
@@ -558,10 +555,10 @@ Friend Module ADO
                 ' Test mode only probes the connection with a throwaway object. It never assigns
                 ' _DBCONN_MASTER and never shows a message.
                 If test = True Then
-                    Using MDL_DSN As New SqlConnection(ConnectionString)
+                    Using testConnection As New SqlConnection(ConnectionString)
                         Try
-                            MDL_DSN.Open()
-                            MDL_DSN.Close()
+                            testConnection.Open()
+                            testConnection.Close()
                             Return 0
                         Catch ex As Exception
                             Return -1
@@ -605,13 +602,13 @@ Friend Module ADO
                 End If
 
                 If test = True Then
-                    Using MDL_DSN As New SqlConnection(ConnectionString)
+                    Using testConnection As New SqlConnection(ConnectionString)
                         Try
-                            MDL_DSN.Open()
-                            MDL_DSN.Close()
+                            testConnection.Open()
+                            testConnection.Close()
                             ' Clearing the pool after the probe means DBExistCheck leaves no
                             ' connection attached to the database.
-                            SqlConnection.ClearPool(MDL_DSN)
+                            SqlConnection.ClearPool(testConnection)
                             Return 0
                         Catch ex As Exception
                             Return -1

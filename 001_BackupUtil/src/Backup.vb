@@ -34,29 +34,29 @@ Public Module Backup
         ' Returns the folder holding master's data file. Restores use it as the place for the
         ' restored database files. It falls back to the System folder when no row comes back or
         ' anything throws.
-        Dim sqlconst_server As SqlConnection
+        Dim masterConnection As SqlConnection
         Dim SqlCommand As SqlCommand
         Dim Adapter As SqlDataAdapter
         Dim tblMaster As New DataTable
-        Dim DBmaster As String
+        Dim connectionString As String
         Try
             '// --- Master データベースへの接続文字列を生成 --------------
 
             ' SQL接続文字列の生成
-            DBmaster = "server=" & Definitions.DBInfo.Server & _
+            connectionString = "server=" & Definitions.DBInfo.Server & _
                                 ";Initial Catalog=master;User Id=" & Definitions.DBInfo.UID & _
                                 ";Password=" & Definitions.DBInfo.PWD & ";"
 
             '// --- Master データベースへの接続 ------------------------
 
-            sqlconst_server = New SqlConnection(DBmaster)
-            sqlconst_server.Open()
+            masterConnection = New SqlConnection(connectionString)
+            masterConnection.Open()
 
             '// ===[masterデータベースを現在使用しているファイルパスを取得]==========================================
 
-            Dim sqlstr_server As String = (String.Format("SELECT filename FROM sysdatabases WHERE name = '{0}'", "master"))
+            Dim sqlstr_server As String = "SELECT filename FROM sysdatabases WHERE name = 'master'"
             SqlCommand = New SqlCommand
-            SqlCommand.Connection = sqlconst_server '関連付ける
+            SqlCommand.Connection = masterConnection '関連付ける
             SqlCommand.CommandType = CommandType.Text
             SqlCommand.CommandText = sqlstr_server
             SqlCommand.ExecuteNonQuery()
@@ -64,7 +64,7 @@ Public Module Backup
             Adapter.Fill(tblMaster)
             ' The rows are already copied into tblMaster, so the connection can be closed before
             ' they are read.
-            sqlconst_server.Close()
+            masterConnection.Close()
             If tblMaster.Rows.Count = 0 Then
                 Return Environment.GetFolderPath(Environment.SpecialFolder.System)
             End If
@@ -72,9 +72,8 @@ Public Module Backup
             ' The filename column holds the full path of master's data file. For example,
             ' "D:\SQL\DATA\master.mdf" becomes "D:\SQL\DATA".
             Dim mdfFileName As String = CType(tblMaster.Rows(0)(0), String)
-            Dim pathName As String = (System.IO.Path.GetDirectoryName(mdfFileName))
-            Dim dirName As String = (pathName)
-            If (System.IO.Directory.Exists(dirName) = False) Then
+            Dim dirName As String = System.IO.Path.GetDirectoryName(mdfFileName)
+            If System.IO.Directory.Exists(dirName) = False Then
                 System.IO.Directory.CreateDirectory(dirName)
             End If
 
@@ -116,9 +115,9 @@ Public Module Backup
         If DoBackground = True Then
             destinationPath = My.Settings.BackupDestDir_DB
         Else
-            Using flg As New frmPrompt_DB
-                If flg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    destinationPath = flg.BackupDestination
+            Using frm As New frmPrompt_DB
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    destinationPath = frm.BackupDestination
                 Else
                     Return False
                 End If
@@ -151,9 +150,9 @@ Public Module Backup
     ''' Returns Nothing when the dialog is cancelled. Callers treat Nothing as "stop".
     ''' </summary>
     Private Function SelectUsbDrive(ByVal restore As Boolean) As SelectDriveDialog.DriveInfoItem
-        Using dlg1 As New SelectDriveDialog(restore)
-            If dlg1.ShowDialog = DialogResult.OK Then
-                Return dlg1.SelectedItem
+        Using dlg As New SelectDriveDialog(restore)
+            If dlg.ShowDialog = DialogResult.OK Then
+                Return dlg.SelectedItem
             End If
         End Using
 
@@ -177,11 +176,11 @@ Public Module Backup
             Dim msg As String
             ' "MEisterLE_Backup" at the drive root must match the name used by FullRestore,
             ' BackupToUsbMemory and RestoreFromUsbMemory.
-            Dim bAkiPath As String = IO.Path.Combine(sItem.DriveInfo.Name, "MEisterLE_Backup")
-            If IO.Directory.Exists(bAkiPath) = True Then
-                msg = String.Format("{0}" & vbCrLf & "上記のバックアップが更新されます。" & vbCrLf & vbCrLf & "処理を開始してもよろしいですか？", bAkiPath)
+            Dim usbBackupPath As String = IO.Path.Combine(sItem.DriveInfo.Name, "MEisterLE_Backup")
+            If IO.Directory.Exists(usbBackupPath) = True Then
+                msg = String.Format("{0}" & vbCrLf & "上記のバックアップが更新されます。" & vbCrLf & vbCrLf & "処理を開始してもよろしいですか？", usbBackupPath)
             Else
-                msg = String.Format("{0}" & vbCrLf & "上記の場所にバックアップが作成されます。" & vbCrLf & vbCrLf & "処理を開始してもよろしいですか？", bAkiPath)
+                msg = String.Format("{0}" & vbCrLf & "上記の場所にバックアップが作成されます。" & vbCrLf & vbCrLf & "処理を開始してもよろしいですか？", usbBackupPath)
             End If
 
             ' Button2 (Cancel) is the default, so pressing Enter does not start the backup.
@@ -199,10 +198,9 @@ Public Module Backup
         ' The database backup goes into the DBBackup folder inside the shared folder. The setting
         ' must be saved before Backup_DB(True) reads it. Because the backup lands there, the later
         ' copy of the shared folder carries it to the USB drive.
-        Dim AkiDir As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")   '追加
-        My.Settings.BackupDestDir_Full = AkiDir
-        Dim DB As String = AkiDir
-        My.Settings.BackupDestDir_DB = DB
+        Dim dbBackupDir As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")   '追加
+        My.Settings.BackupDestDir_Full = dbBackupDir
+        My.Settings.BackupDestDir_DB = dbBackupDir
         My.Settings.Save()
         'データベース
         If Backup_DB(True) = False Then
@@ -245,15 +243,14 @@ Public Module Backup
                 Return False
             End If
 
-            Dim di As New System.IO.DirectoryInfo(Definitions.PATHInfo.SharedFolder)
-            Dim bakiPath As String = IO.Path.Combine(sItem.DriveInfo.Name, "MEisterLE_Backup")
+            Dim usbBackupPath As String = IO.Path.Combine(sItem.DriveInfo.Name, "MEisterLE_Backup")
 
-            If IO.Directory.Exists(bakiPath) = False Then
-                MessageBox.Show(bakiPath + vbCrLf + vbCrLf + "バックアップデータが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If IO.Directory.Exists(usbBackupPath) = False Then
+                MessageBox.Show(usbBackupPath + vbCrLf + vbCrLf + "バックアップデータが見つかりません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return False
             End If
 
-            Dim msg As String = String.Format("{0}" & vbCrLf & vbCrLf & "上記の場所から復元されます。" & vbCrLf & "処理を開始してもよろしいですか？", bakiPath)
+            Dim msg As String = String.Format("{0}" & vbCrLf & vbCrLf & "上記の場所から復元されます。" & vbCrLf & "処理を開始してもよろしいですか？", usbBackupPath)
             If MessageBox.Show(msg, "確認", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.OK Then
                 Return False
             End If
@@ -271,10 +268,9 @@ Public Module Backup
         If fromUsbMemory = True Then
             If RestoreFromUsbMemory(sItem) = False Then Return False
         End If
-        Dim AkiDir As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")   '追加
-        My.Settings.BackupDestDir_Full = AkiDir
-        Dim DB As String = AkiDir
-        My.Settings.BackupDestDir_DB = DB
+        Dim dbBackupDir As String = IO.Path.Combine(Definitions.PATHInfo.SharedFolder, "DBBackup")   '追加
+        My.Settings.BackupDestDir_Full = dbBackupDir
+        My.Settings.BackupDestDir_DB = dbBackupDir
         My.Settings.Save()
 
         ' For a local restore sItem is still Nothing at this point.
@@ -283,8 +279,6 @@ Public Module Backup
     End Function
 
     Private Function BackupToUsbMemory(ByVal item As SelectDriveDialog.DriveInfoItem) As Boolean
-
-        Dim driveFormat As String = item.DriveInfo.DriveFormat
 
         Dim bat As New System.Text.StringBuilder
 
@@ -352,9 +346,9 @@ Public Module Backup
             destinationPath = My.Settings.BackupDestDir_Files
         Else
             '保存先を取得
-            Using flg As New frmPrompt_Files
-                If flg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    destinationPath = flg.BackupDestination
+            Using frm As New frmPrompt_Files
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    destinationPath = frm.BackupDestination
                 Else
                     Return
                 End If
@@ -371,16 +365,16 @@ Public Module Backup
             IO.Directory.CreateDirectory(batDir)
         End If
 
-        Dim BacFilePath As String = IO.Path.Combine(batDir, "backup_files.bat")
+        Dim batFilePath As String = IO.Path.Combine(batDir, "backup_files.bat")
         ' Deleting first means the log shows only this run.
-        If IO.File.Exists(BacFilePath) = True Then IO.File.Delete(BacFilePath)
+        If IO.File.Exists(batFilePath) = True Then IO.File.Delete(batFilePath)
 
         Dim logFilePath As String = IO.Path.Combine(batDir, "BackupLog_Files.log")
         If IO.File.Exists(logFilePath) = True Then IO.File.Delete(logFilePath)
 
         ' cmd.exe reads batch files in the console code page, and Shift-JIS matches the Japanese
         ' one, so the echoed text displays correctly.
-        Dim sw As New IO.StreamWriter(BacFilePath, False, System.Text.Encoding.GetEncoding("SHIFT-JIS"))
+        Dim sw As New IO.StreamWriter(batFilePath, False, System.Text.Encoding.GetEncoding("SHIFT-JIS"))
         sw.WriteLine("rem ----------------------------------------------------------------------------")
         sw.WriteLine("rem MEister LE の添付ファイル等のコピーバックアップ処理")
         sw.WriteLine("rem ----------------------------------------------------------------------------")
@@ -411,7 +405,7 @@ Public Module Backup
         '処理は待つ
         With New Process
             ' WaitForExit blocks the UI thread until the copy finishes.
-            .StartInfo.FileName = BacFilePath
+            .StartInfo.FileName = batFilePath
             .Start()
             .WaitForExit()
         End With
@@ -470,11 +464,11 @@ Public Module Backup
         Dim tFileInfo As New System.IO.FileInfo(fileName)
         ' The file's creation time is formatted and parsed back. The message drops the seconds and
         ' the leading zeros.
-        Dim dataStr As String = tFileInfo.CreationTime.ToString("yyyy/MM/dd HH:mm:ss")
+        Dim dateStr As String = tFileInfo.CreationTime.ToString("yyyy/MM/dd HH:mm:ss")
         Dim msg As String
 
-        If IsDate(dataStr) = True Then
-            msg = CType(dataStr, Date).ToString("yyyy年M月d日 H時m分") & " のバックアップデータからデータベースを復元します。" & vbCrLf & _
+        If IsDate(dateStr) = True Then
+            msg = CType(dateStr, Date).ToString("yyyy年M月d日 H時m分") & " のバックアップデータからデータベースを復元します。" & vbCrLf & _
                   "よろしいですか？"
 
         Else
@@ -501,7 +495,7 @@ Public Module Backup
         End If
 
         ' This is read before the drop, so the restored files go into the server's data folder.
-        Dim OriDev As String = GetDatabaseDir()
+        Dim databaseDir As String = GetDatabaseDir()
 
         'データベースの削除
         i = DropDatabase(DB.MEDB, errMessage)
@@ -514,7 +508,7 @@ Public Module Backup
             Return False
         End If
         'ファイルを指定してデータベースの復元
-        i = RestoreDatabase(DB.MEDB, fileName, errMessage, OriDev)
+        i = RestoreDatabase(DB.MEDB, fileName, errMessage, databaseDir)
 
         If i <> 0 Then
             DB_Close(DB.master)
@@ -576,16 +570,6 @@ Public Module Backup
             Return False
         End If
 
-        Dim serial As String
-        If System.IO.Path.GetExtension(fileName) = ".db_" Then
-            serial = ""
-        Else
-            ' IndexOf is 0-based and Mid is 1-based, so the result starts at the first underscore
-            ' in the full path. For example, "C:\x\medb_1.bak" gives "_1.bak". A path without an
-            ' underscore has no serial.
-            serial = If(fileName.Contains("_"), Mid(fileName, fileName.IndexOf("_") + 1), "")
-        End If
-
         ' A .db_ file creates a new database rather than restoring a backup.
         If System.IO.Path.GetExtension(fileName) = ".db_" Then
             '確認
@@ -595,11 +579,11 @@ Public Module Backup
             End If
         Else
             Dim tFileInfo As New System.IO.FileInfo(fileName)
-            Dim dataStr As String = tFileInfo.CreationTime.ToString("yyyy/MM/dd HH:mm:ss")
+            Dim dateStr As String = tFileInfo.CreationTime.ToString("yyyy/MM/dd HH:mm:ss")
             Dim msg As String
 
-            If IsDate(dataStr) = True Then
-                msg = CType(dataStr, Date).ToString("yyyy年M月d日 H時m分") & " のバックアップデータからデータベースを復元します。" & vbCrLf & _
+            If IsDate(dateStr) = True Then
+                msg = CType(dateStr, Date).ToString("yyyy年M月d日 H時m分") & " のバックアップデータからデータベースを復元します。" & vbCrLf & _
                       "よろしいですか？"
             Else
                 msg = "バックアップデータからデータベースを復元します。" & vbCrLf & "よろしいですか？"
@@ -622,7 +606,7 @@ Public Module Backup
             Return False
         End If
 
-        Dim OriDev As String = GetDatabaseDir()
+        Dim databaseDir As String = GetDatabaseDir()
 
         'データベースの削除
         i = DropDatabase(DB.MEDB, errMessage)
@@ -634,7 +618,7 @@ Public Module Backup
             Return False
         End If
         'ファイルを指定してデータベースの復元
-        i = RestoreDatabase(DB.MEDB, fileName, errMessage, OriDev)
+        i = RestoreDatabase(DB.MEDB, fileName, errMessage, databaseDir)
 
         If i <> 0 Then
             DB_Close(DB.master)
@@ -721,8 +705,8 @@ Public Module Backup
             ' The loop repeats until the chosen folder has the same name as the shared folder,
             ' compared case-insensitively, or the user gives up. Yes opens the dialog again.
             Do
-                Dim DiOrginal As New System.IO.DirectoryInfo(Definitions.PATHInfo.SharedFolder)
-                fileDialog.Description = String.Format("復元ソースの 「{0}」 フォルダーを指定してください。", DiOrginal.Name)
+                Dim diOriginal As New System.IO.DirectoryInfo(Definitions.PATHInfo.SharedFolder)
+                fileDialog.Description = String.Format("復元ソースの 「{0}」 フォルダーを指定してください。", diOriginal.Name)
 
                 If fileDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     Dim diSource As New System.IO.DirectoryInfo(fileDialog.SelectedPath)

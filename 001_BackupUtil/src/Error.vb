@@ -17,9 +17,6 @@ Friend Module [Error]
         Try
             ErrorLog(PstrMethod, PintErrNo, PstrErrDescription, PstrStackTrace, sw)
             sw.Close()
-
-            If ShowMessageBox Then
-            End If
         Catch ex As Exception
             ' A failure while writing the entry is only shown as a stack trace and is not rethrown
             ' to the caller.
