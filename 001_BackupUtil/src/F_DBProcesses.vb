@@ -50,12 +50,11 @@ Public Class F_DBProcesses
     Private Sub btnKill_Click(sender As System.Object, e As System.EventArgs) Handles btnKill.Click
         If MessageBox.Show("全てのクライアントコンピュータを MEister のデータベースから強制的に切断しますか？", "確認", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) <> Windows.Forms.DialogResult.Yes Then Exit Sub
 
-        Dim ret As Integer
         Dim next_process_id As Integer
         For i As Integer = 0 To dgvProcesses.RowCount - 1
             ' The column name must match the one in the table from GetProcesses_medb.
             next_process_id = CInt(dgvProcesses("プロセスID", i).Value)
-            ret = KillProcess(next_process_id)
+            KillProcess(next_process_id)
         Next
         ' Reloading shows any sessions that are left, and once none remain, Kill is disabled and
         ' Cancel reads "閉じる".

@@ -22,7 +22,7 @@ Partial Class SelectDriveDialog
     'コード エディターを使って変更しないでください。
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblDrive = New System.Windows.Forms.Label()
         Me.cboDrives = New System.Windows.Forms.ComboBox()
         Me.btnOk = New System.Windows.Forms.Button()
         Me.btnCancel = New System.Windows.Forms.Button()
@@ -34,14 +34,14 @@ Partial Class SelectDriveDialog
         CType(Me.pbWarning, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'Label1
+        'lblDrive
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(12, 9)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(193, 18)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Text = "バックアップに使用するドライブ:"
+        Me.lblDrive.AutoSize = True
+        Me.lblDrive.Location = New System.Drawing.Point(12, 9)
+        Me.lblDrive.Name = "lblDrive"
+        Me.lblDrive.Size = New System.Drawing.Size(193, 18)
+        Me.lblDrive.TabIndex = 0
+        Me.lblDrive.Text = "バックアップに使用するドライブ:"
         '
         'cboDrives
         '
@@ -141,7 +141,7 @@ Partial Class SelectDriveDialog
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnOk)
         Me.Controls.Add(Me.cboDrives)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblDrive)
         Me.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
@@ -155,7 +155,7 @@ Partial Class SelectDriveDialog
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblDrive As System.Windows.Forms.Label
     Friend WithEvents cboDrives As System.Windows.Forms.ComboBox
     Friend WithEvents btnOk As System.Windows.Forms.Button
     Friend WithEvents btnCancel As System.Windows.Forms.Button

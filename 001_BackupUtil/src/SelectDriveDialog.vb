@@ -32,9 +32,9 @@ Public Class SelectDriveDialog
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         _restore = restore
         If restore = True Then
-            Label1.Text = "バックアップが保存されているドライブ:"
+            lblDrive.Text = "バックアップが保存されているドライブ:"
         Else
-            Label1.Text = "バックアップに使用するドライブ:"
+            lblDrive.Text = "バックアップに使用するドライブ:"
         End If
         lnkHelp.Visible = restore
 
@@ -137,7 +137,6 @@ Public Class SelectDriveDialog
 
         ' Owner draw is required for DrawItem, and so for the icons, to run.
         cboDrives.DrawMode = DrawMode.OwnerDrawFixed
-        Dim hImg As IntPtr
         Dim shfi As SHFILEINFO = New SHFILEINFO
         _ImageList = New ImageList()
         _ImageList.ImageSize = New Size(16, 16)
@@ -154,9 +153,9 @@ Public Class SelectDriveDialog
             Dim di As New IO.DriveInfo(drive)
 
             If (IsAvailableDrive(di)) Then
-                hImg = Win32.SHGetFileInfo(di.Name, 0, shfi,
-                                           System.Runtime.InteropServices.Marshal.SizeOf(shfi),
-                                           Win32.SHGFI_ICON Or Win32.SHGFI_SMALLICON)
+                Win32.SHGetFileInfo(di.Name, 0, shfi,
+                                    System.Runtime.InteropServices.Marshal.SizeOf(shfi),
+                                    Win32.SHGFI_ICON Or Win32.SHGFI_SMALLICON)
 
                 Dim ic As Icon = Icon.FromHandle(shfi.hIcon)
                 _ImageList.Images.Add(ic)
@@ -181,10 +180,10 @@ Public Class SelectDriveDialog
         If cboDrives.Items.Count > 1 Then
             cboDrives.Items.Insert(0, New DriveInfoItem("(選択してください)"))
         ElseIf cboDrives.Items.Count = 0 Then
-            Dim dr As DialogResult = MessageBox.Show("選択できるドライブがありません。",
-                                                     Me.Text,
-                                                     MessageBoxButtons.OK,
-                                                     MessageBoxIcon.Error)
+            MessageBox.Show("選択できるドライブがありません。",
+                            Me.Text,
+                            MessageBoxButtons.OK,
+                            MessageBoxIcon.Error)
             btnOk.Enabled = False
             Return
         End If
@@ -240,16 +239,13 @@ Public Class SelectDriveDialog
         End If
         If Directory.Exists([shared]) = False Then Return False
 
-        Dim att = Classes.Definitions.GetFolderName_AttachedFiles()
-        Dim AttachedFile = Path.Combine([shared], att)
+        Dim AttachedFile = Path.Combine([shared], Classes.Definitions.GetFolderName_AttachedFiles())
         If Directory.Exists(AttachedFile) = False Then Return False
 
-        Dim chk = Classes.Definitions.GetFolderName_CheckLists()
-        Dim CheckLists = Path.Combine([shared], chk)
+        Dim CheckLists = Path.Combine([shared], Classes.Definitions.GetFolderName_CheckLists())
         If Directory.Exists(CheckLists) = False Then Return False
 
-        Dim db = Classes.Definitions.GetFolderName_DBBackup()
-        Dim DBBackup = Path.Combine([shared], db)
+        Dim DBBackup = Path.Combine([shared], Classes.Definitions.GetFolderName_DBBackup())
         If Directory.Exists(DBBackup) = False Then Return False
 
         Return True
@@ -257,7 +253,6 @@ Public Class SelectDriveDialog
     
     Private Sub lnkHelp_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkHelp.LinkClicked
         Dim dirinfo = New DirectoryInfo(GD.PATHInfo.SharedFolder)
-        Dim sharedName As String = dirinfo.Name
         ' {0} is a line break. The folders named here must stay the same as those hasEnoughFolders
         ' checks.
         Dim msg As String = String.Format("復元に使用するドライブには{0}「{1}」フォルダーがあり、その中に{0}「{2}」フォルダーがバックアップされている必要があります。{0}{0}「{2}」フォルダーには{0}　「{3}」フォルダー{0}　「{4}」フォルダー{0}　「{5}」フォルダー{0}が含まれていなければなりません。",

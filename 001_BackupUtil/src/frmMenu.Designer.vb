@@ -35,7 +35,7 @@ Partial Class frmMenu
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
         Me.Panel1 = New System.Windows.Forms.Panel()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.btnDBProcesses = New System.Windows.Forms.Button()
         Me.btnBackupUsbMemory_Create = New System.Windows.Forms.Button()
         Me.btnBackupUsbMemory_Restore = New System.Windows.Forms.Button()
         Me.Panel2 = New System.Windows.Forms.Panel()
@@ -172,16 +172,16 @@ Partial Class frmMenu
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "このツールはバックアップをとったり、" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "バックアップからデータを戻したりする" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "ためのツールです。"
         '
-        'Button1
+        'btnDBProcesses
         '
-        Me.Button1.AutoSize = True
-        Me.Button1.Location = New System.Drawing.Point(224, 384)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(107, 28)
-        Me.Button1.TabIndex = 11
-        Me.Button1.Text = "DBプロセス確認"
-        Me.Button1.UseVisualStyleBackColor = True
-        Me.Button1.Visible = False
+        Me.btnDBProcesses.AutoSize = True
+        Me.btnDBProcesses.Location = New System.Drawing.Point(224, 384)
+        Me.btnDBProcesses.Name = "btnDBProcesses"
+        Me.btnDBProcesses.Size = New System.Drawing.Size(107, 28)
+        Me.btnDBProcesses.TabIndex = 11
+        Me.btnDBProcesses.Text = "DBプロセス確認"
+        Me.btnDBProcesses.UseVisualStyleBackColor = True
+        Me.btnDBProcesses.Visible = False
         '
         'btnBackupUsbMemory_Create
         '
@@ -255,7 +255,7 @@ Partial Class frmMenu
         Me.Controls.Add(Me.lblVersion)
         Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.Panel2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnDBProcesses)
         Me.Controls.Add(Me.btnClose)
         Me.Controls.Add(Me.btnSetEnvironment)
         Me.Controls.Add(Me.btnRestore_Files)
@@ -292,7 +292,7 @@ Partial Class frmMenu
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnDBProcesses As System.Windows.Forms.Button
     Friend WithEvents btnBackupUsbMemory_Create As System.Windows.Forms.Button
     Friend WithEvents btnBackupUsbMemory_Restore As System.Windows.Forms.Button
     Friend WithEvents Panel2 As System.Windows.Forms.Panel

@@ -44,25 +44,23 @@ Public Class frmMenu
     End Sub
 
     Private Sub frmMenu_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        Dim ret As Boolean = False
+        Dim settingMissing As Boolean = False
         ' Shown runs after Load, so DBExistCheck has already run. An empty server name disables
         ' the database buttons.
-        If Not (String.IsNullOrEmpty(GlobalDefinitions.Definitions.DBInfo.Server)) Then
-        Else
+        If String.IsNullOrEmpty(GlobalDefinitions.Definitions.DBInfo.Server) Then
             btnBackup_DB.Enabled = False
             btnRestore_DB.Enabled = False
-            ret = True
+            settingMissing = True
         End If
-        If (IO.Directory.Exists(GlobalDefinitions.Definitions.PATHInfo.SharedFolder)) Then
-        Else
+        If Not IO.Directory.Exists(GlobalDefinitions.Definitions.PATHInfo.SharedFolder) Then
             btnBackup_Files.Enabled = False
             btnRestore_Files.Enabled = False
-            ret = True
+            settingMissing = True
         End If
 
         ' Either prerequisite missing also disables both any-location buttons, and focus moves to
         ' the settings button.
-        If (ret) Then
+        If settingMissing Then
             btnBackup_Full.Enabled = False
             btnRestore_Full.Enabled = False
 
@@ -74,7 +72,6 @@ Public Class frmMenu
         If (_canceled) Then
             e.Cancel = True
             _canceled = False
-        Else
         End If
     End Sub
 
@@ -166,18 +163,15 @@ Public Class frmMenu
 
     Private Sub btnSetEnvironment_Click(sender As Object, e As EventArgs) Handles btnSetEnvironment.Click
         Using fsettings As New frmSettings
-            Dim ret As System.Windows.Forms.DialogResult = fsettings.ShowDialog
-
-            If (ret = Windows.Forms.DialogResult.OK) Then
-            End If
+            fsettings.ShowDialog()
         End Using
 
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnDBProcesses_Click(sender As Object, e As EventArgs) Handles btnDBProcesses.Click
         Dim fRes As New F_DBProcesses
-        Dim dlgRet As System.Windows.Forms.DialogResult = fRes.ShowDialog
+        fRes.ShowDialog()
         fRes.Dispose()
 
     End Sub

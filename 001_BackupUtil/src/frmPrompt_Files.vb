@@ -122,7 +122,6 @@ Public Class frmPrompt_Files
             ' folder F is stored as F\MEisterLEバックアップ.
             sTargetDir = IO.Path.Combine(sTargetDir, "MEisterLEバックアップ")
             My.Settings.BackupDestDir_Files = sTargetDir
-            sTargetDir = IO.Path.Combine(sTargetDir, sNameFolder)
         End If
 
         '   変更した場合、Save

@@ -46,7 +46,7 @@ Public Class frmSettings
                 If IO.Directory.Exists(SelectedDir) Then
                     .SelectedPath = SelectedDir
                 Else
-                    .SelectedPath = (System.Environment.GetFolderPath(Environment.SpecialFolder.MyComputer))
+                    .SelectedPath = System.Environment.GetFolderPath(Environment.SpecialFolder.MyComputer)
                 End If
                 .Description = Description
                 If (.ShowDialog() = DialogResult.OK) Then
