@@ -32,11 +32,11 @@ Public Class MECatalog
         _PurchaceNameValue = ""
         ' Category codes are strings, so the marker is stored as text. Compare against "-99", not
         ' the number.
-        _CategoryCodeValue = (-99).ToString
+        _CategoryCodeValue = SELECTVAL_CONFIRM.ToString
         _CategoryNameValue = ""
-        _CategoryCodeSub1Value = (-99).ToString
+        _CategoryCodeSub1Value = SELECTVAL_CONFIRM.ToString
         _CategoryNameSub1Value = ""
-        _CategoryCodeSub2Value = (-99).ToString
+        _CategoryCodeSub2Value = SELECTVAL_CONFIRM.ToString
         _CategoryNameSub2Value = ""
         _PictPathValue = ""
         _ModelCodeValue = (-1).ToString

@@ -59,7 +59,7 @@ Public Class MEMachine
  Private _DateOfRequestValue As String = ""
  Private _RequestNoValue As String = ""
  Private _ExRequestDocExistFValue As Boolean = False
- Private _DateOfExRrequestValue As String = ""
+ Private _DateOfExRequestValue As String = ""
  Private _ExRequestNoValue As String = ""
  Private _DateOfAbandonValue As String = ""
  Private _AbondonmentFValue As Boolean
@@ -632,10 +632,10 @@ DescriptionAttribute("サブカテゴリ名")> _
  DescriptionAttribute("稟議書年月日")> _
  Public Property 稟議書年月日() As String
   Get
-   Return _DateOfExRrequestValue
+   Return _DateOfExRequestValue
   End Get
   Set(value As String)
-   _DateOfExRrequestValue = value
+   _DateOfExRequestValue = value
   End Set
  End Property
  <CategoryAttribute("購入・償却情報"), _
@@ -1085,9 +1085,9 @@ DescriptionAttribute("サブカテゴリ名")> _
   _KanriNoValue = ""
   _EquipPictPathValue = ""
   _EquipName = ""
-  _MakerCodeValue = -99
+  _MakerCodeValue = SELECTVAL_CONFIRM
   _MakerNameValue = ""
-  _SupplyerCodeValue = -99
+  _SupplyerCodeValue = SELECTVAL_CONFIRM
   _SupplyerNameValue = ""
   _CategoryCodeValue = ""
   _CategoryNameValue = ""
@@ -1105,15 +1105,15 @@ DescriptionAttribute("サブカテゴリ名")> _
   _SPDHinCode = ""
   _JANCodeValue = ""
   _ApprovalNoValue = ""
-  _FacilityCode = -99
+  _FacilityCode = SELECTVAL_CONFIRM
   _FacilityName = ""
-  _ManagementPostCodeValue = -99
+  _ManagementPostCodeValue = SELECTVAL_CONFIRM
   _ManagementPostNameValue = ""
-  _DispositionPostCodeValue = -99
+  _DispositionPostCodeValue = SELECTVAL_CONFIRM
   _DispositionPostNameValue = ""
-  _ClassDivCodeValue = -99
+  _ClassDivCodeValue = SELECTVAL_CONFIRM
   _ClassDivNameValue = ""
-  _EXMainteDivCodeValue = -99
+  _EXMainteDivCodeValue = SELECTVAL_CONFIRM
   _EXMainteDivNameValue = ""
   _CapacitanceValue = ""
 
@@ -1129,13 +1129,13 @@ DescriptionAttribute("サブカテゴリ名")> _
   _DateOfRequestValue = Format(Today, "yyyy/MM/dd")
   _RequestNoValue = ""
   _ExRequestDocExistFValue = False
-  _DateOfExRrequestValue = Format(Today, "yyyy/MM/dd")
+  _DateOfExRequestValue = Format(Today, "yyyy/MM/dd")
   _ExRequestNoValue = ""
   _DateOfAbandonValue = ""
   _AbondonmentFValue = False
   _ManifestoExistFValue = False
   _ManifestoNoValue = ""
-  _MainteUserCodeValue = -99
+  _MainteUserCodeValue = SELECTVAL_CONFIRM
   _MainteUserNameValue = ""
 
   _YearlyMainteValue = False

@@ -138,19 +138,16 @@ Partial Module M_ADO
     ''' and the remainder gives two digits. Example: 203 gives "sC03", and 5 gives "sA05".
     ''' </summary>
     Private Function ConvertSubCategoryCodeToString(subCategoryValue As Integer) As String
-        Dim sc As Integer
-        sc = subCategoryValue Mod 100
+        Dim number As Integer
+        number = subCategoryValue Mod 100
 
-        Dim lc As Integer
-        lc = subCategoryValue \ 100
+        Dim letterIndex As Integer
+        letterIndex = subCategoryValue \ 100
 
-        Dim lcs As String
-        lcs = Chr(Asc("A"c) + lc)
+        Dim letter As String
+        letter = Chr(Asc("A"c) + letterIndex)
 
-        Dim ret As String
-        ret = String.Format("s{0}{1:00}", lcs, sc)
-
-        Return ret
+        Return String.Format("s{0}{1:00}", letter, number)
     End Function
 
     ''' <summary>
@@ -158,19 +155,17 @@ Partial Module M_ADO
     ''' trailing digits are the remainder. Example: "sC03" gives 2 * 100 + 3 = 203.
     ''' </summary>
     Private Function ConvertSubCategoryCodeToInt(subCategoryValue As String) As Integer
-        Dim sc As Integer
+        Dim number As Integer
         ' When no trailing digits are found the helper yields -1, and that value is added as is.
-        sc = M_Common.CMN_GetNumericValueFromString(subCategoryValue, M_Definition.文字列切り出し.FromRight)
+        number = M_Common.CMN_GetNumericValueFromString(subCategoryValue, M_Definition.文字列切り出し.FromRight)
 
-        Dim lcs As String
+        Dim letter As String
         ' Needs at least two characters; a shorter string throws here.
-        lcs = subCategoryValue.Chars(1)
-        Dim lc As Integer
-        lc = Asc(lcs) - Asc("A"c)
+        letter = subCategoryValue.Chars(1)
+        Dim letterIndex As Integer
+        letterIndex = Asc(letter) - Asc("A"c)
 
-        Dim ret As Integer
-        ret = lc * 100 + sc
-        Return ret
+        Return letterIndex * 100 + number
     End Function
 
 End Module

@@ -14,7 +14,7 @@ Partial Module M_ADO
         ' The result stays 0 unless no row is found, the class cannot be filled or an error occurs.
         ADO_GetData2Class = 0
 
-        Dim UCaseBuf As String = ""
+        Dim strSQL As String = ""
         Dim mycmd As System.Data.SqlClient.SqlDataAdapter
         Dim rs As New System.Data.DataSet
 
@@ -40,107 +40,107 @@ Partial Module M_ADO
                 Case クラス名.機器情報クラス                'Add 2011/11/09
                     ' The equipment and alert classes read through stored procedures, and the
                     ' remaining classes read their tables directly.
-                    UCaseBuf = "EXEC SP_SchEquipmentByEquipNo @Key"
+                    strSQL = "EXEC SP_SchEquipmentByEquipNo @Key"
                 Case クラス名.定期点検アラートクラス        'Add 2011/11/09
-                    UCaseBuf = "EXEC SP_SchPeriodicCheckInfo @Key"
+                    strSQL = "EXEC SP_SchPeriodicCheckInfo @Key"
                 Case クラス名.カタログクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Catalog"
-                    UCaseBuf = UCaseBuf & " WHERE [カタログコード] = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Catalog"
+                    strSQL = strSQL & " WHERE [カタログコード] = @Key"
                 Case クラス名.保守クラス ' 管理コード --> Equips
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Equips"
-                    UCaseBuf = UCaseBuf & " WHERE [管理コード] = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Equips"
+                    strSQL = strSQL & " WHERE [管理コード] = @Key"
                 Case クラス名.待機履歴クラス                '待機履歴番号 --> WaitHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_WaitHistory"
-                    UCaseBuf = UCaseBuf & " WHERE HistoryID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_WaitHistory"
+                    strSQL = strSQL & " WHERE HistoryID = @Key"
                 Case クラス名.日常点検履歴クラス            '履歴ID       --> DailyCheck
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_DailyCheck"
-                    UCaseBuf = UCaseBuf & " WHERE 履歴ID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_DailyCheck"
+                    strSQL = strSQL & " WHERE 履歴ID = @Key"
                 Case クラス名.使用履歴クラス                '使用履歴ID   --> UseHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_UseHistory"
-                    UCaseBuf = UCaseBuf & " WHERE HistoryID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_UseHistory"
+                    strSQL = strSQL & " WHERE HistoryID = @Key"
                 Case クラス名.保守履歴クラス                '保守履歴ID   --> MaintenanceHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_MaintenanceHistory"
-                    UCaseBuf = UCaseBuf & " WHERE 保守履歴ID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_MaintenanceHistory"
+                    strSQL = strSQL & " WHERE 保守履歴ID = @Key"
                 Case クラス名.定期点検履歴クラス                '保守履歴ID   --> PeriodicCheckHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_PeriodicCheck"
-                    UCaseBuf = UCaseBuf & " WHERE 保守履歴ID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_PeriodicCheck"
+                    strSQL = strSQL & " WHERE 保守履歴ID = @Key"
                 Case クラス名.定期点検新規登録クラス                '管理コード    --> Equips
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Equips"
-                    UCaseBuf = UCaseBuf & " WHERE [管理コード] = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Equips"
+                    strSQL = strSQL & " WHERE [管理コード] = @Key"
                 Case クラス名.ステータスクラス              '管理コード    --> QM_Status
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Status"
-                    UCaseBuf = UCaseBuf & " WHERE [管理コード] = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Status"
+                    strSQL = strSQL & " WHERE [管理コード] = @Key"
                 Case クラス名.ステータス履歴クラス          '履歴ID    --> QT_StatusHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_StatusHistory"
-                    UCaseBuf = UCaseBuf & " WHERE 履歴ID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_StatusHistory"
+                    strSQL = strSQL & " WHERE 履歴ID = @Key"
                 Case クラス名.貸出履歴クラス                '貸出ID    --> QT_RentHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_RentHistory"
-                    UCaseBuf = UCaseBuf & " WHERE 貸出ID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_RentHistory"
+                    strSQL = strSQL & " WHERE 貸出ID = @Key"
                 Case クラス名.貸出履歴_貸出中クラス      '貸出ID    --> QT_RentHistory
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_RentHistory_StillRenting"
-                    UCaseBuf = UCaseBuf & " WHERE 管理コード = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_RentHistory_StillRenting"
+                    strSQL = strSQL & " WHERE 管理コード = @Key"
                 Case クラス名.クラス分類クラス  '  Add 2012/10/30 Extension START
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM M_ClassDiv"
-                    UCaseBuf = UCaseBuf & " WHERE ClassDivCode = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM M_ClassDiv"
+                    strSQL = strSQL & " WHERE ClassDivCode = @Key"
                 Case クラス名.特定保守管理区分クラス  ' Add 2012/10/30 Extension START
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM M_EXMaintenanceDivision"
-                    UCaseBuf = UCaseBuf & " WHERE EXMainteDivCode = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM M_EXMaintenanceDivision"
+                    strSQL = strSQL & " WHERE EXMainteDivCode = @Key"
                 Case クラス名.修理依頼伝票クラス    'Add 2013/05/28
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM Q_VoucherHistory"
-                    UCaseBuf = UCaseBuf & " WHERE VoucherNo = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM Q_VoucherHistory"
+                    strSQL = strSQL & " WHERE VoucherNo = @Key"
                 Case クラス名.日報クラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM T_DailyReport"
-                    UCaseBuf = UCaseBuf & " WHERE ReportID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM T_DailyReport"
+                    strSQL = strSQL & " WHERE ReportID = @Key"
                 Case クラス名.月報クラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM T_MonthlyReport"
-                    UCaseBuf = UCaseBuf & " WHERE ReportID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM T_MonthlyReport"
+                    strSQL = strSQL & " WHERE ReportID = @Key"
                 Case クラス名.添付文書マスタクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM M_AttachedFileList"
-                    UCaseBuf = UCaseBuf & " WHERE FileID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM M_AttachedFileList"
+                    strSQL = strSQL & " WHERE FileID = @Key"
                 Case クラス名.メーカマスタクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Maker"
-                    UCaseBuf = UCaseBuf & " WHERE メーカコード = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Maker"
+                    strSQL = strSQL & " WHERE メーカコード = @Key"
                 Case クラス名.仕入先マスタクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_Supplier"
-                    UCaseBuf = UCaseBuf & " WHERE 仕入先コード = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_Supplier"
+                    strSQL = strSQL & " WHERE 仕入先コード = @Key"
                 Case クラス名.ユーザマスタクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QM_User"
-                    UCaseBuf = UCaseBuf & " WHERE ユーザコード = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QM_User"
+                    strSQL = strSQL & " WHERE ユーザコード = @Key"
                 Case クラス名.権限マスタクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM M_Authority"
-                    UCaseBuf = UCaseBuf & " WHERE AuthorityCode = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM M_Authority"
+                    strSQL = strSQL & " WHERE AuthorityCode = @Key"
                 Case クラス名.定期点検間隔クラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM M_PeriodicCheckInterval"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM M_PeriodicCheckInterval"
                     ' This is the only query that takes two parameters. MemoID is matched with
                     ' @Key and EquipNo with the object passed in.
-                    UCaseBuf = UCaseBuf & " WHERE EquipNo = @EquipNo AND MemoID = @Key"
+                    strSQL = strSQL & " WHERE EquipNo = @EquipNo AND MemoID = @Key"
                 Case クラス名.メッセージクラス
-                    UCaseBuf = "SELECT *"
-                    UCaseBuf = UCaseBuf & " FROM QT_MessageList"
-                    UCaseBuf = UCaseBuf & " WHERE メッセージID = @Key"
+                    strSQL = "SELECT *"
+                    strSQL = strSQL & " FROM QT_MessageList"
+                    strSQL = strSQL & " WHERE メッセージID = @Key"
 
             End Select
 
@@ -151,7 +151,7 @@ Partial Module M_ADO
             End If
 
 
-            mycmd = New SqlDataAdapter(UCaseBuf, GdbCONN)
+            mycmd = New SqlDataAdapter(strSQL, GdbCONN)
             ' The key is always sent as text. Appending "" turns a Nothing key into an empty
             ' string, so the parameter value is never Nothing.
             mycmd.SelectCommand.Parameters.AddWithValue("@Key", CStr(UpperKey) & "")
@@ -244,10 +244,10 @@ Partial Module M_ADO
 
 
                         'Update Start 2019/06/19
-                        UCaseBuf = "SELECT DepartmentCode FROM M_RelationalDepartment WHERE EquipCode = @Key"
+                        strSQL = "SELECT DepartmentCode FROM M_RelationalDepartment WHERE EquipCode = @Key"
                         'Update End 2019/06/19
 
-                        mycmd = New SqlDataAdapter(UCaseBuf, GdbCONN)
+                        mycmd = New SqlDataAdapter(strSQL, GdbCONN)
                         ' The related departments are looked up by the same key as the equipment
                         ' row.
                         mycmd.SelectCommand.Parameters.AddWithValue("@Key", CStr(UpperKey) & "")

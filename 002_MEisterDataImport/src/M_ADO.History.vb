@@ -51,7 +51,7 @@ Partial Module M_ADO
             cm.Parameters.Add(prm02)
 
             'ストアドプロシージャー実行
-            Dim iCount2 As Integer = cm.ExecuteNonQuery()
+            cm.ExecuteNonQuery()
 
             ' A NULL output gives -1, the same value as an error, so callers cannot tell the two
             ' apart.

@@ -359,7 +359,7 @@ Partial Module M_ADO
                 'すべて選択追加
                 Dim MyRow As DataRow = MyDS.Tables("TEMP").NewRow
                 '-100, <全て>
-                MyRow.Item(0) = -100
+                MyRow.Item(0) = SELECTVAL_ALL
                 MyRow.Item(1) = "<全て>"
                 ' Each option row is inserted at index 0, so the last one inserted ends up on top.
                 ' With AllowAll and AllowNone set and ConfirmCancel left at its default, the list
@@ -372,7 +372,7 @@ Partial Module M_ADO
                 'キャンセルオプション(条件付き)追加
                 Dim MyRow2 As DataRow = MyDS.Tables("TEMP").NewRow
                 '-99, (選択してください)
-                MyRow2.Item(0) = -99
+                MyRow2.Item(0) = SELECTVAL_CONFIRM
                 MyRow2.Item(1) = "(選択してください)"
                 MyDS.Tables("TEMP").Rows.InsertAt(MyRow2, 0)
             End If
@@ -381,7 +381,7 @@ Partial Module M_ADO
                 'ブランクオプションの追加
                 Dim MyRow3 As DataRow = MyDS.Tables("TEMP").NewRow
                 '-1, *未選択*
-                MyRow3.Item(0) = -1
+                MyRow3.Item(0) = SELECTVAL_None
                 MyRow3.Item(1) = "*未選択*"
                 MyDS.Tables("TEMP").Rows.InsertAt(MyRow3, 0)
             End If
@@ -390,7 +390,7 @@ Partial Module M_ADO
                 'すべて選択追加
                 Dim MyRow As DataRow = MyDS.Tables("TEMP").NewRow
                 '-100, <全て>
-                MyRow.Item(0) = -100
+                MyRow.Item(0) = SELECTVAL_ALL
                 MyRow.Item(1) = "<全て>"
                 ' With AllAfterAll, the <全て> row goes after the last table row instead of among
                 ' the option rows at the top.
@@ -471,7 +471,7 @@ Partial Module M_ADO
 
         Dim c As SqlCommand
         Dim MySQL As String
-        Dim MODEBUF As Integer
+        Dim intRet As Integer
 
         ' The machine record supplies the status and the management and disposition post codes
         ' copied into the new row.
@@ -484,8 +484,8 @@ Partial Module M_ADO
             If Not (GdbCONN.State = ConnectionState.Open) Then GdbCONN.Open()
 
             '機種名取得
-            MODEBUF = ADO_GetData2Class(EquipNo, vMachine, M_Definition.クラス名.機器情報クラス, Nothing)
-            If MODEBUF <> 0 Then Return -1
+            intRet = ADO_GetData2Class(EquipNo, vMachine, M_Definition.クラス名.機器情報クラス, Nothing)
+            If intRet <> 0 Then Return -1
 
             ' The new HistoryID is the last issued ID plus one, read just before the insert. It is
             ' written explicitly into the row, and it is the value the function returns.

@@ -83,7 +83,6 @@ Partial Module M_ADO
         Dim psSQL As String
         Dim pcmdData As New SqlCommand
         Dim padaData As SqlDataAdapter
-        Dim pintRows As Integer
         Dim pintRecordCount As Integer = -1
         Dim pprmOutput As New SqlParameter("@RetSQL", SqlDbType.NVarChar)
         pprmOutput.Size = 4000
@@ -133,7 +132,7 @@ Partial Module M_ADO
             End Select
 
             ' The procedure runs here and again in Fill, so it executes twice per call.
-            pintRows = pcmdData.ExecuteNonQuery()
+            pcmdData.ExecuteNonQuery()
 
             'Datasetを取得する
             PdsGridData = New DataSet

@@ -29,12 +29,12 @@ Partial Module M_ADO
             End If
 
             'データベースコマンドオブジェクトを生成
-            Dim _str As String = "SP_Update_Category_CurrentSeqNo"
+            Dim spName As String = "SP_Update_Category_CurrentSeqNo"
 
             __CategCode.Value = CategoryCode
 
             'データベースコマンドオブジェクトを生成
-            command = New SqlCommand(_str, GdbCONN)
+            command = New SqlCommand(spName, GdbCONN)
             command.CommandType = CommandType.StoredProcedure
             ' The return-value parameter must stay the first one added, because it is read back as
             ' Parameters(0).
@@ -499,7 +499,6 @@ Partial Module M_ADO
     ''' </summary>
     Public Function ADO_GetOperationTime(ByVal EquipCode As String, ByVal BaseDatetime As Date) As Long
         Dim prgDataBase As SqlClient.SqlCommand     '	データベースコマンドオブジェクト
-        Dim intRet As Integer                       '	リターン値（影響のあった行数）
         Dim strSQL As String                        'データセット返却用SQL文
         Dim lngTmp As Long
 
@@ -547,7 +546,7 @@ Partial Module M_ADO
             End With
 
             '	クエリーを実行
-            intRet = prgDataBase.ExecuteNonQuery()
+            prgDataBase.ExecuteNonQuery()
 
 
             lngTmp = CLng(__Result.Value)
@@ -589,7 +588,6 @@ Partial Module M_ADO
     ''' -1 when there is none or on any error.
     ''' </summary>
     Public Function ADO_GetCurrentHistoryID(ByVal EquipNo As String, ByVal HistoryType As enm履歴一覧) As Long
-        Dim intRet As Integer                       '	リターン値（影響のあった行数）
         Dim strSQL As String                        '		データセット返却用SQL文
         Dim prgDataBase As SqlClient.SqlCommand     '			データベースコマンドオブジェクト
 
@@ -643,7 +641,7 @@ Partial Module M_ADO
             End With
 
             '	クエリーを実行
-            intRet = prgDataBase.ExecuteNonQuery()
+            prgDataBase.ExecuteNonQuery()
 
             ' A NULL output means the equipment has no current history of this type.
             If IsDBNull(Result.Value) = False Then

@@ -95,8 +95,8 @@ Partial Module M_ADO
                 ' Besides empty and Nothing, the texts "-1", "-99" and "-100" are also stored as
                 ' NULL. Sub category 1 has no such check and is always passed through as it
                 ' stands.
-                If .サブカテゴリコード2 = "" Or IsNothing(.サブカテゴリコード2) = True Or .サブカテゴリコード2 = (-1).ToString _
-                   Or .サブカテゴリコード2 = (-100).ToString Or .サブカテゴリコード2 = (-99).ToString Then
+                If .サブカテゴリコード2 = "" Or IsNothing(.サブカテゴリコード2) = True Or .サブカテゴリコード2 = SELECTVAL_None.ToString _
+                   Or .サブカテゴリコード2 = SELECTVAL_ALL.ToString Or .サブカテゴリコード2 = SELECTVAL_CONFIRM.ToString Then
                     P_CategoryCodeSub2.Value = DBNull.Value
                 Else
                     P_CategoryCodeSub2.Value = .サブカテゴリコード2

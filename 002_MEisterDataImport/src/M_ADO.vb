@@ -70,8 +70,6 @@ Partial Module M_ADO
     ''' Function for returning DataTable of New Equipment after comparing and reading format text file 
     ''' </summary>
     Public Function ADO_GetDT_NewEquipment(ByVal EquipNoTable As DataTable) As DataTable
-        Dim EquipNo As Long = 0
-
         Try
             Dim SQL As String
             Dim Adapter As SqlDataAdapter
@@ -249,8 +247,6 @@ Partial Module M_ADO
             Dim NewUserTable As DataTable
             Dim NewUserRow As DataRow
 
-            Dim NewUserCount As Long = 0
-
             NewUserTable = New DataTable
             NewUserTable.Columns.Add("ユーザコード", GetType(Long))
             NewUserTable.Columns.Add("ユーザ名", GetType(String))
@@ -289,7 +285,6 @@ Partial Module M_ADO
                         NewUserRow("ユーザコード") = -2
                         NewUserRow("ユーザ名") = UserNameTable.Rows(i)(TargetName)
                         NewUserRow("未登録") = True
-                        NewUserCount += 1
                     End If
                 End If
                 ' Every input row, a blank name included, adds one output row, so the output

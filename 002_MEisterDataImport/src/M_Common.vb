@@ -31,9 +31,7 @@ Module M_Common
 
             ' The main database settings come from the registry, not from the XML file.
             Conf.Server = GetRegInfo("DBServer")
-            Dim AuthoMode As Integer
-            AuthoMode = GetRegInfo("AuthoMode")
-            Conf.AuthorizationMode = AuthoMode
+            Conf.AuthorizationMode = GetRegInfo("AuthoMode")
 
             Conf.UID = GetRegInfo("UID")
             ' The registry password is stored encrypted and is decrypted before use.
@@ -170,7 +168,7 @@ Module M_Common
 
     Public Function CMN_DBNull2Selectval_None(n As Object) As Integer
         If IsDBNull(n) Then
-            Return -1   '選択なし
+            Return SELECTVAL_None
         Else
             Return n
         End If
@@ -248,9 +246,7 @@ Module M_Common
             Case Else
 
         End Select
-        Rst = CStr(-1)
-        CMN_GetNumericValueFromString = Rst       '文字列を返します。
-        Exit Function
+        CMN_GetNumericValueFromString = -1
 
     End Function
 

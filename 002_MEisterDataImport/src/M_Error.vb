@@ -41,13 +41,13 @@ Module M_Error
         Try
             TW.WriteLine("//---- LogStart ---------------------------------------------------------------")
             ' Milliseconds are padded to three digits, so 7 gives 007.
-            TW.WriteLine("" & Chr(9) & "     OCCUREDDATE :" & Format(Now(), "yyyy/MM/dd HH:mm:ss") & "." & Format(Now().Millisecond, "00#"))
-            TW.WriteLine("" & Chr(9) & "         BUILDNO :" & Application.ProductVersion)
-            TW.WriteLine("" & Chr(9) & "      METHODNAME :" & MethodName)
+            TW.WriteLine(vbTab & "     OCCUREDDATE :" & Format(Now(), "yyyy/MM/dd HH:mm:ss") & "." & Format(Now().Millisecond, "00#"))
+            TW.WriteLine(vbTab & "         BUILDNO :" & Application.ProductVersion)
+            TW.WriteLine(vbTab & "      METHODNAME :" & MethodName)
             ' Padded to five digits, so 42 gives 00042.
-            TW.WriteLine("" & Chr(9) & "      ERR_NUMBER :" & Format(ErrNo, "0000#"))
-            TW.WriteLine("" & Chr(9) & " ERR_DESCRIPTION :" & ErrDescription)
-            TW.WriteLine("" & Chr(9) & "      STACKTRACE :" + vbCrLf + "===============================================================================" + vbCrLf + StackTrace)
+            TW.WriteLine(vbTab & "      ERR_NUMBER :" & Format(ErrNo, "0000#"))
+            TW.WriteLine(vbTab & " ERR_DESCRIPTION :" & ErrDescription)
+            TW.WriteLine(vbTab & "      STACKTRACE :" + vbCrLf + "===============================================================================" + vbCrLf + StackTrace)
             TW.WriteLine("-----------------------------------------------------------------" & " LogEnd ----//" + vbCrLf)
             ' Flushing pushes the entry to the file even if the caller never closes the writer.
             ' Errors here are shown in a message box and are not rethrown.

@@ -4,15 +4,13 @@ Module M_REG
 
         '取得するレジストリキーはローカルマシンのレジストリサブキー
         Dim regSubKey As String = "SOFTWARE\MedicalSupport\MEisterLE\Server\Database"
-        '値の名前
-        Dim regName As String = ValueName
         Try
             ' OpenSubKey returns Nothing for a missing key, which makes the next line throw
             ' NullReferenceException and turns into a Nothing result below. A missing value reads
             ' as Nothing and the key is still closed.
             Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(regSubKey)
 
-            Dim regVal As String = CStr(regKey.GetValue(regName))
+            Dim regVal As String = CStr(regKey.GetValue(ValueName))
 
             regKey.Close()
             GetRegInfo = regVal

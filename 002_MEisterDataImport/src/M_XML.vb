@@ -36,9 +36,9 @@ Module M_XML
                 ' The drive root usually ends with a separator already, as in C:\, so only the folder
                 ' name is appended. The else branch adds the separator when it is missing.
                 If rootPath.Chars(rootPath.Length - 1) = System.IO.Path.DirectorySeparatorChar Then
-                    SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "MEister\" + SETTINGXML
+                    SETTINGFILE = rootPath + "MEister\" + SETTINGXML
                 Else
-                    SETTINGFILE = System.IO.Path.GetPathRoot(Environment.GetFolderPath(Environment.SpecialFolder.System)) + "\MEister\" + SETTINGXML
+                    SETTINGFILE = rootPath + "\MEister\" + SETTINGXML
                 End If
             End If
             ' A first command-line argument overrides the default path completely.

@@ -95,10 +95,10 @@ Public Class MaintenanceCard
     Private _EquipPictValue As String
 
     '年間保守契約
-    Private _YearyMainteContractValue As Boolean
+    Private _YearlyMainteContractValue As Boolean
 
     '年間保守費用
-    Private _YearyMaingeCostValue As Long
+    Private _YearlyMainteCostValue As Long
 
     '対応区分コード
     Private _MainteClassifyCodeValue As Integer
@@ -519,10 +519,10 @@ Public Class MaintenanceCard
 
     Public Property 年間保守契約有無() As Boolean
         Get
-            Return _YearyMainteContractValue
+            Return _YearlyMainteContractValue
         End Get
         Set(ByVal Value As Boolean)
-            _YearyMainteContractValue = Value
+            _YearlyMainteContractValue = Value
         End Set
     End Property
 
@@ -531,10 +531,10 @@ Public Class MaintenanceCard
     ''' </summary>
     Public Property 年間保守費用() As Long
         Get
-            Return _YearyMaingeCostValue
+            Return _YearlyMainteCostValue
         End Get
         Set(ByVal Value As Long)
-            _YearyMaingeCostValue = Value
+            _YearlyMainteCostValue = Value
         End Set
     End Property
 

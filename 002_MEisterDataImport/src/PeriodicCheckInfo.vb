@@ -241,11 +241,10 @@ Public Class PeriodicCheckInfo
         _DateOfNextCheckB(0) = _DateOfNextCheck
 
         Dim resultDataSet As DataSet = New DataSet
-        Dim ret As Integer
 
         objPeriodicCheckIntervalMasterInfo.Mode = M_Definition.enmPeriodicCheckIntervalMaster.M_Equipment
         objPeriodicCheckIntervalMasterInfo.Code = _EquipNo
-        ret = M_ADO.ADO_GetDatasetFromSPWithParams(resultDataSet, M_Definition.enmStoredProcWithParams.定期点検間隔, objPeriodicCheckIntervalMasterInfo)
+        M_ADO.ADO_GetDatasetFromSPWithParams(resultDataSet, M_Definition.enmStoredProcWithParams.定期点検間隔, objPeriodicCheckIntervalMasterInfo)
 
         ' Rows are appended when the query returns one or more. With zero rows, the arrays keep
         ' just entry 0.

@@ -333,7 +333,7 @@ Public Class PeriodicHistory
         _LoginName = ""
         _Memo = ""
         ' The category ID resets to -99, unlike the -1 used for the other codes in this class.
-        _MemoID = -99
+        _MemoID = SELECTVAL_CONFIRM
 
         _Cost = 0
 

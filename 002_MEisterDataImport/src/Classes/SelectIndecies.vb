@@ -193,7 +193,7 @@ Namespace Classes
         ''' Overwrites any earlier settings for a spreadsheet with the same file name.
         ''' </summary>
         Public Sub Save()
-            Dim rc = XmlUtil.Serialize(Me, FileName)
+            XmlUtil.Serialize(Me, FileName)
         End Sub
 
         Public Sub Load()
