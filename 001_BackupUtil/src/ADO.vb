@@ -202,7 +202,6 @@ Friend Module ADO
     '''     0：正常終了　0以外：異常終了</returns>
     ''' ------------------------------------------------------------------------------------
     Public Function RestoreDatabase(database As DB, BAKFile As String, ByRef msg As String, dbPath As String) As Integer
-        Dim backupFileName As String = Definitions.DBInfo.DataBase     'バックアップファイル名（拡張子なし）
         Dim commandText As String = ""              'コマンド文字列
         Dim serverPath As String
 
