@@ -223,8 +223,8 @@ Public Class FA2_DataConfirm_TRentHistory
                     Case "返却予定日", "返却日時"
                         Dim dtVal As Date = CMN_DBNull2ZeroDt(_FormSource.Rows(r)(dt.Columns(c).ColumnName))
                         ' DateTime.MinValue, or DBNull for a column left unmapped, marks a missing date.
-                        ' It is stored as DBNull, and
-                        ' SetData2Class then stores DATETIME_NothingValue_ADO in its place.
+                        ' It is stored as DBNull, and SetData2Class then stores
+                        ' DATETIME_NothingValue_ADO in its place.
                         If dtVal = DateTime.MinValue Then
                             dr(c) = DBNull.Value
                         Else
