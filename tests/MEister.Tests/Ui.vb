@@ -86,7 +86,6 @@ Public Class Ui
                     If modal IsNot Nothing Then modal.DialogResult = DialogResult.Cancel Else open.ForEach(Sub(f) f.Close())
                     Return
                 End If
-                If Environment.GetEnvironmentVariable("UI_TRACE") IsNot Nothing Then Console.WriteLine("tick " & queue.Count & " " & String.Join(",", Application.OpenForms.OfType(Of Form)().Select(Function(x) If(x.GetType().Name = "MessageBoxForm", MessageText(x), x.GetType().Name))))
                 If queue.Count = 0 OrElse Not queue.Peek().Ready() Then Return
                 Dim s = queue.Dequeue()
                 ' Posted, so that a dialog the step opens runs its own loop outside this handler.
@@ -114,13 +113,13 @@ End Class
 
 ''' <summary>BackupUtil as a host runs it: the menu from the program's start, then a job.</summary>
 Public Module Menu
-    ''' <summary>Opens the menu from the program's start and runs a job from it, as a host would.</summary>
     ''' <summary>The program's start in a fresh process: no connection left from an earlier start.</summary>
     Public Sub Start()
         FreshProcess()
         Startup.Main()
     End Sub
 
+    ''' <summary>Opens the menu from the program's start and runs a job from it, as a host would.</summary>
     Public Sub FromMenu(job As Action, ParamArray steps As Ui.Step())
         Ui.Run(AddressOf Start, {Ui.Shown(Of frmMenu)(Sub(f) f.BeginInvoke(Sub()
                                                                                       Try
@@ -137,7 +136,6 @@ Public Module Menu
                                                  f.btnOK.PerformClick()
                                              End Sub)
     End Function
-
 End Module
 
 ''' <summary>MEisterDataImport as its users start it (a fresh process: no connection left over).</summary>
